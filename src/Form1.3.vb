@@ -1,0 +1,13 @@
+Imports upxlib.Upx
+Imports upxlib.Upx.Constants
+
+
+Partial Public Class Form1
+
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+
+#End Region
+
+End Class
