@@ -194,7 +194,7 @@ Public Class CMUCalFunctions
 
     Dim SepPos As Integer
 
-    SepPos = FilePath.LastIndexOf("\"c)
+    SepPos = FilePath.LastIndexOf(IO.Path.DirectorySeparatorChar)
     FolderPath = FilePath.Remove(SepPos, FilePath.Length - SepPos)
 
   End Function
@@ -2612,10 +2612,10 @@ Public Class CMUCalFunctions
       ' Same name derivation as RunMultipleOnSingle: the quoted "C:\x\speech.wav" gives speech.
       ' The loop below picks the first free number starting at 1, so the files become
       ' speech_1.wav, speech_2.wav and so on.
-      Value = Value.Substring(Value.LastIndexOf("\"c) + 1)
+      Value = Value.Substring(Value.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
       Value = Value.Remove(Value.Length - 5, 5)
 
-      BaseName = DegradedDirectory & "\" & Value & "_"
+      BaseName = DegradedDirectory & IO.Path.DirectorySeparatorChar & Value & "_"
       Do
         i += 1
       Loop Until Not File.Exists(BaseName & i.ToString & ".wav")
@@ -2693,11 +2693,11 @@ Public Class CMUCalFunctions
     ' The reply holds the path in quotes. Taking the text after the last backslash and dropping
     ' the last 5 characters removes the closing quote and ".wav": "C:\x\speech.wav" in quotes
     ' becomes speech. A reply without a backslash keeps the opening quote.
-    SignalName = SignalName.Substring(SignalName.LastIndexOf("\"c) + 1)
+    SignalName = SignalName.Substring(SignalName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
     SignalName = SignalName.Remove(SignalName.Length - 5, 5)
 
     If DegradedDirectory <> String.Empty Then
-      BaseName = DegradedDirectory & "\" & SignalName & "_"
+      BaseName = DegradedDirectory & IO.Path.DirectorySeparatorChar & SignalName & "_"
     End If
 
     MeasType = UPVQuery("SENSe:FUNCtion?")

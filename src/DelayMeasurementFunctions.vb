@@ -1424,7 +1424,7 @@ Public Class DelayMeasurementFunctions
 
         ' The instrument returns the path in single quotes. The name after the last backslash is
         ' taken, with a fallback to a forward slash, and the trailing quote is trimmed.
-        Signal = SignalPath.Substring(SignalPath.LastIndexOf("\"c) + 1).TrimEnd("'"c)
+        Signal = SignalPath.Substring(SignalPath.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).TrimEnd("'"c)
 
         If Signal.Length = SignalPath.Length Then
           Signal = SignalPath.Substring(SignalPath.LastIndexOf("/"c) + 1).TrimEnd("'"c)
@@ -1503,7 +1503,7 @@ Public Class DelayMeasurementFunctions
                   End If
                   ' The name has second resolution and "hh" is the 12-hour clock. Curves saved
                   ' within the same second share a name, and the earlier file is deleted.
-                  CrossCorrFile = CurveDirectory & "\" & DateTime.Now.ToString("yyMMdd-hhmmss") & ".txt"
+                  CrossCorrFile = CurveDirectory & IO.Path.DirectorySeparatorChar & DateTime.Now.ToString("yyMMdd-hhmmss") & ".txt"
 
                   NewRow("CrossCorrelationFile") = CrossCorrFile
                   If System.IO.File.Exists(CrossCorrFile) Then
@@ -1652,7 +1652,7 @@ Public Class DelayMeasurementFunctions
           Return False
         End If
 
-        Signal = SignalPath.Substring(SignalPath.LastIndexOf("\"c) + 1).TrimEnd("'"c)
+        Signal = SignalPath.Substring(SignalPath.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).TrimEnd("'"c)
 
         If Signal.Length = SignalPath.Length Then
           Signal = SignalPath.Substring(SignalPath.LastIndexOf("/"c) + 1).TrimEnd("'"c)
@@ -1738,7 +1738,7 @@ Public Class DelayMeasurementFunctions
                   If Not System.IO.Directory.Exists(CurveDirectory) Then
                     System.IO.Directory.CreateDirectory(CurveDirectory)
                   End If
-                  CrossCorrFile = CurveDirectory & "\" & DateTime.Now.ToString("yyMMdd-hhmmss") & ".txt"
+                  CrossCorrFile = CurveDirectory & IO.Path.DirectorySeparatorChar & DateTime.Now.ToString("yyMMdd-hhmmss") & ".txt"
 
                   NewRow("CrossCorrelationFile") = CrossCorrFile
                   If System.IO.File.Exists(CrossCorrFile) Then

@@ -417,7 +417,7 @@ Partial Public Class Form1
         Me.CurvesFolderTextBox.Name = "CurvesFolderTextBox"
         Me.CurvesFolderTextBox.Size = New System.Drawing.Size(272, 21)
         Me.CurvesFolderTextBox.TabIndex = 1
-        Me.CurvesFolderTextBox.Text = "D:\UPV\Curves"
+        Me.CurvesFolderTextBox.Text = LocalRoot("D:\UPV\Curves")
         'DelayRunButton
         Me.DelayRunButton.Location = New System.Drawing.Point(648, 24)
         Me.DelayRunButton.Name = "DelayRunButton"

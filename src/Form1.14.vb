@@ -13,10 +13,10 @@ Partial Public Class Form1
     ''' header.
     ''' </summary>
     Sub LoadSettings()
-        Dim SettingsFile As String = WorkingDir & "\setup.set"
+        Dim SettingsFile As String = WorkingDir & IO.Path.DirectorySeparatorChar & "setup.set"
         Dim SettingsBuffer As String = ""
         Dim BoolBuffer As Boolean = False
-        Dim XMLFile As String = WorkingDir & "\data.xml"
+        Dim XMLFile As String = WorkingDir & IO.Path.DirectorySeparatorChar & "data.xml"
         Try
 
             If System.IO.File.Exists(SettingsFile) = True Then

@@ -14,15 +14,15 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub SaveSettings()
 
-        Dim FileName As String = WorkingDir & "\setup.set"
-        Dim DataFile As String = WorkingDir & "\data.xml"
+        Dim FileName As String = WorkingDir & IO.Path.DirectorySeparatorChar & "setup.set"
+        Dim DataFile As String = WorkingDir & IO.Path.DirectorySeparatorChar & "data.xml"
         Try
 
             ' The old file is gone before the new one is opened, so an exception below leaves no
             ' complete earlier settings.
-            If File.Exists(WorkingDir & "\setup.set") = True Then
+            If File.Exists(WorkingDir & IO.Path.DirectorySeparatorChar & "setup.set") = True Then
 
-                File.Delete(WorkingDir & "\setup.set")
+                File.Delete(WorkingDir & IO.Path.DirectorySeparatorChar & "setup.set")
 
             End If
 

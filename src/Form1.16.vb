@@ -69,8 +69,8 @@ Partial Public Class Form1
         Dim Version As String = String.Empty
 
         Try
-            If IO.File.Exists(WorkingDir & "\Version.Inf") Then
-                FileOpen(4, WorkingDir & "\Version.Inf", OpenMode.Input)
+            If IO.File.Exists(WorkingDir & IO.Path.DirectorySeparatorChar & "Version.Inf") Then
+                FileOpen(4, WorkingDir & IO.Path.DirectorySeparatorChar & "Version.Inf", OpenMode.Input)
                 If LineInput(4) = "UPV_1GA62_VER" Then Version = LineInput(4)
                 FileClose(4)
             End If
@@ -82,11 +82,11 @@ Partial Public Class Form1
     End Function
     Private Sub WriteVersionFile()
         Try
-            If IO.File.Exists(WorkingDir & "\Version.Inf") Then
-                IO.File.Delete(WorkingDir & "\Version.Inf")
+            If IO.File.Exists(WorkingDir & IO.Path.DirectorySeparatorChar & "Version.Inf") Then
+                IO.File.Delete(WorkingDir & IO.Path.DirectorySeparatorChar & "Version.Inf")
             End If
 
-            FileOpen(4, WorkingDir & "\Version.Inf", OpenMode.Output)
+            FileOpen(4, WorkingDir & IO.Path.DirectorySeparatorChar & "Version.Inf", OpenMode.Output)
 
             PrintLine(4, "UPV_1GA62_VER")
             ' This is the form's Version member, the same value Form1_Load compares the stamp
@@ -108,7 +108,7 @@ Partial Public Class Form1
         Dim CurrentFileInfo As System.IO.FileInfo
         Dim FileInfos() As System.IO.FileInfo
         Dim CurrentFileInfos() As System.IO.FileInfo
-        Dim ProjectDir As New System.IO.DirectoryInfo(ProgramDir & "\Files")
+        Dim ProjectDir As New System.IO.DirectoryInfo(ProgramDir & IO.Path.DirectorySeparatorChar & "Files")
         Dim CurrentDir As New System.IO.DirectoryInfo(WorkingDir)
         Dim BaseFile As String
         Dim File As String
@@ -132,15 +132,15 @@ Partial Public Class Form1
                         ' leaves all remaining files as they are; No alone skips this one.
                         If RepairDlg.ShowDialog() = DialogResult.Yes Then
                             If RepairDlg.ApplyToAll Then
-                                Files = System.IO.Directory.GetFiles(ProgramDir & "\Files")
+                                Files = System.IO.Directory.GetFiles(ProgramDir & IO.Path.DirectorySeparatorChar & "Files")
                                 For Index = 0 To Files.Length - 1
                                     BaseFile = Files(Index)
-                                    File = WorkingDir & "\" & BaseFile.Substring(BaseFile.LastIndexOf("\"c) + 1)
+                                    File = WorkingDir & IO.Path.DirectorySeparatorChar & BaseFile.Substring(BaseFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                                     System.IO.File.Copy(BaseFile, File, True)
                                 Next Index
                                 Exit Sub
                             Else
-                                System.IO.File.Copy(ProgramDir & "\Files\" & FileInfo.Name, WorkingDir & "\" & CurrentFileInfo.Name, True)
+                                System.IO.File.Copy(ProgramDir & IO.Path.DirectorySeparatorChar & "Files" & IO.Path.DirectorySeparatorChar & FileInfo.Name, WorkingDir & IO.Path.DirectorySeparatorChar & CurrentFileInfo.Name, True)
                             End If
                         Else
                             If RepairDlg.ApplyToAll Then
@@ -185,25 +185,25 @@ Partial Public Class Form1
         ' top-level files of Files are copied, not subfolders.
         If Not System.IO.Directory.Exists(WorkingDir) Then
             System.IO.Directory.CreateDirectory(WorkingDir)
-            Files = System.IO.Directory.GetFiles(ProgramDir & "\Files")
+            Files = System.IO.Directory.GetFiles(ProgramDir & IO.Path.DirectorySeparatorChar & "Files")
 
             For Each BaseFile In Files
-                File = WorkingDir & "\" & BaseFile.Substring(BaseFile.LastIndexOf("\"c) + 1)
+                File = WorkingDir & IO.Path.DirectorySeparatorChar & BaseFile.Substring(BaseFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                 System.IO.File.Copy(BaseFile, File)
             Next BaseFile
             WriteVersionFile()
         Else
             ' Only an exact match with the version stamp skips the update prompt and runs the
             ' integrity check instead. A missing Version.Inf counts as outdated.
-            If IO.File.Exists(WorkingDir & "\Version.Inf") Then
+            If IO.File.Exists(WorkingDir & IO.Path.DirectorySeparatorChar & "Version.Inf") Then
                 If ReadVersionFile() = Version Then ShowUpgrade = False
             End If
             If ShowUpgrade = True Then
                 If MessageBox.Show("Old version of working directory detected. Do you want to update (recommended)?", _
                         "Input and Output Calibration for PESQ", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                    Files = System.IO.Directory.GetFiles(ProgramDir & "\Files")
+                    Files = System.IO.Directory.GetFiles(ProgramDir & IO.Path.DirectorySeparatorChar & "Files")
                     For Each BaseFile In Files
-                        File = WorkingDir & "\" & BaseFile.Substring(BaseFile.LastIndexOf("\"c) + 1)
+                        File = WorkingDir & IO.Path.DirectorySeparatorChar & BaseFile.Substring(BaseFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                         System.IO.File.Copy(BaseFile, File, True)
                     Next BaseFile
                     WriteVersionFile()
@@ -211,9 +211,9 @@ Partial Public Class Form1
                     ' Declining keeps edited files and only adds newly shipped ones. The version
                     ' stamp is not rewritten, so this prompt comes back on every start until the
                     ' update is accepted.
-                    Files = System.IO.Directory.GetFiles(ProgramDir & "\Files")
+                    Files = System.IO.Directory.GetFiles(ProgramDir & IO.Path.DirectorySeparatorChar & "Files")
                     For Each BaseFile In Files
-                        File = WorkingDir & "\" & BaseFile.Substring(BaseFile.LastIndexOf("\"c) + 1)
+                        File = WorkingDir & IO.Path.DirectorySeparatorChar & BaseFile.Substring(BaseFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                         If Not System.IO.File.Exists(File) Then
                             System.IO.File.Copy(BaseFile, File)
                         End If
@@ -350,7 +350,7 @@ Partial Public Class Form1
                     End If
 
                     ' Save last selection of calibration values path
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 End If
             End With
         Catch ex As Exception
@@ -383,7 +383,7 @@ Partial Public Class Form1
                     DecoderCalFileTextBox3.Text = .FileName
 
                     ' Save last selection of calibration values path
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 Else
                     ' Cancelling the save keeps the typed value but clears the file boxes, so they
                     ' never name a file holding a different value.
@@ -421,7 +421,7 @@ Partial Public Class Form1
                     End If
 
                     ' Save last selection of calibration values path
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 End If
             End With
         Catch ex As Exception
@@ -450,7 +450,7 @@ Partial Public Class Form1
                     EncoderCalFileTextBox2.Text = .FileName
 
                     ' Save last selection of calibration values path
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 Else
                     ' Cancelling the save keeps the typed value but clears the file boxes.
                     EncoderCalFileTextBox1.Text = ""
@@ -487,7 +487,7 @@ Partial Public Class Form1
                     End If
 
                     ' Save last selection of calibration values path
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 End If
             End With
         Catch ex As Exception
@@ -517,7 +517,7 @@ Partial Public Class Form1
                     MobileInCalFilter = ""
 
                     ' Save last selection of calibration values path
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 Else
                     MobileInCalFileTextBox1.Text = ""
                     MobileInCalFileTextBox2.Text = ""
@@ -555,7 +555,7 @@ Partial Public Class Form1
                     End If
 
                     ' Save last selection of calibration values path
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 End If
             End With
         Catch ex As Exception

@@ -35,7 +35,7 @@ Partial Public Class Form1
                     ' Keeps the folder of the chosen file for the next dialog by cutting from the
                     ' last backslash to the end, e.g. "C:\Cal\mob.ccl" gives "C:\Cal" with no
                     ' trailing backslash.
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 Else
                     MobileOutCalFileTextBox1.Text = ""
                     MobileOutCalFileTextBox2.Text = ""
@@ -80,7 +80,7 @@ Partial Public Class Form1
                 WavFileTextBox3.Text = .FileName
                 ' Mob. in calibration tab
                 WavFileTextBox4.Text = .FileName
-                SignalDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                SignalDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
             End If
         End With
 
@@ -103,7 +103,7 @@ Partial Public Class Form1
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Uplink out and downlink in calibration tab
                 PreconditionSignalTextBox.Text = .FileName
-                SignalDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                SignalDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
             End If
         End With
 
@@ -129,7 +129,7 @@ Partial Public Class Form1
              "DecoderCalibration", MessageBoxButtons.OK, MessageBoxIcon.Information)
         ' The hint above is modal, so the measurement starts only after the user has confirmed
         ' that the call or helper program is ready.
-        Result = Calib.DecoderCal(WorkingDir & "\DecoderCal.SET") ' Modified in 16.05.
+        Result = Calib.DecoderCal(WorkingDir & IO.Path.DirectorySeparatorChar & "DecoderCal.SET") ' Modified in 16.05.
         ' The connection is closed before the error check, so both the error path and the success
         ' path leave it closed.
         UPVRemote.CloseUpx()
@@ -166,7 +166,7 @@ Partial Public Class Form1
                     DecoderCalFileTextBox1.Text = .FileName
                     DecoderCalFileTextBox2.Text = .FileName
                     DecoderCalFileTextBox3.Text = .FileName
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 Else
                     DecoderCalFileTextBox1.Text = ""
                     DecoderCalFileTextBox2.Text = ""
@@ -194,7 +194,7 @@ Partial Public Class Form1
                 "Start program 'CsWavRec.exe'!" + Chr(13) + Chr(10) + _
                 "Call must be idle.", _
                  "EncoderCalibration", MessageBoxButtons.OK, MessageBoxIcon.Information) ' Modified in 16.05.
-            Result = Calib.EncoderCal(WorkingDir & "\DecoderCal.SET", DecoderCalValue) 'Modified in GA62
+            Result = Calib.EncoderCal(WorkingDir & IO.Path.DirectorySeparatorChar & "DecoderCal.SET", DecoderCalValue) 'Modified in GA62
             UPVRemote.CloseUpx()
 
             If UPVRemote.UPVError = True Then ' New in 6.06.
@@ -221,7 +221,7 @@ Partial Public Class Form1
                         StoreCalFile(.FileName, EncoderCalValue, "encoder") ' Modified in 16.05.
                         EncoderCalFileTextBox1.Text = .FileName
                         EncoderCalFileTextBox2.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         EncoderCalFileTextBox1.Text = ""
                         EncoderCalFileTextBox2.Text = ""
@@ -249,7 +249,7 @@ Partial Public Class Form1
         If DecoderCalValue < 3.0E+38 Then ' Modified in GA62
             UPVRemote.ResetUPVErrorInfo()
             UPVRemote.InitiateUpx("localhost")
-            Result = Calib.MobileOutputCal(WorkingDir & "\DownlinkCal.set", EncoderCalValue)
+            Result = Calib.MobileOutputCal(WorkingDir & IO.Path.DirectorySeparatorChar & "DownlinkCal.set", EncoderCalValue)
             UPVRemote.CloseUpx()
 
             If UPVRemote.UPVError = True Then ' New in 6.06.
@@ -276,7 +276,7 @@ Partial Public Class Form1
                         StoreCalFile(.FileName, MobileOutCalValue, "mobile_out") ' Modified in 16.05.
                         MobileOutCalFileTextBox1.Text = .FileName
                         MobileOutCalFileTextBox2.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         MobileOutCalFileTextBox1.Text = ""
                         MobileOutCalFileTextBox2.Text = ""
@@ -320,7 +320,7 @@ Partial Public Class Form1
                "UMTS: Set 'Voice Settings' to 'Speechcodec Low'!" & Chr(13) & Chr(10) & _
                 "cdma2000: Set 'Voice Coder' to '8k Enhanced (Low)'!", "EncoderCalibration", _
                 MessageBoxButtons.OK, MessageBoxIcon.Information)
-            Result = Calib.MobileInputCal(WorkingDir & "\UplinkCal.SET", DecoderCalValue, GenFilter, slevel)
+            Result = Calib.MobileInputCal(WorkingDir & IO.Path.DirectorySeparatorChar & "UplinkCal.SET", DecoderCalValue, GenFilter, slevel)
             UPVRemote.CloseUpx()
 
             If UPVRemote.UPVError = True Then ' New in 6.06.
@@ -352,7 +352,7 @@ Partial Public Class Form1
                         ' and BrowseUplinkSetup refuse to run unless the current filter text
                         ' equals this one character for character.
                         MobileInCalFilter = GenFilter
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         MobileInCalFileTextBox1.Text = ""
                         MobileInCalFileTextBox2.Text = ""
@@ -552,7 +552,7 @@ Partial Public Class Form1
                         End If
 
                         ' SetupDir is updated only after a load without an analyzer error.
-                        SetupDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        SetupDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
                         If StartCheckBox.Checked Then
                             Calib.StartSingleMeasurement()
@@ -610,15 +610,15 @@ Partial Public Class Form1
 
         Select Case DelaySignalComboBox.SelectedIndex
             Case 0 ' CSS, 32kbps, 48kHz
-                signalFile = WorkingDir & "\CSS_32k_48kHz.wav"
+                signalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_32k_48kHz.wav"
                 ' The duration goes verbatim into the SENS7:TRIG:TRCL command, so it must keep the
                 ' number, a space and the unit "S".
                 waveformCaptureDuration = "1.35 S"
             Case 1 ' CSS, 64kbps, 48kHz
-                signalFile = WorkingDir & "\CSS_64k_48kHz.wav"
+                signalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_64k_48kHz.wav"
                 waveformCaptureDuration = "2.6 S"
             Case 2 ' EF1_2nd_SWB
-                signalFile = WorkingDir & "\ef1_2nd_SWB.wav"
+                signalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "ef1_2nd_SWB.wav"
                 waveformCaptureDuration = "3.1 S"
         End Select
 
@@ -642,7 +642,7 @@ Partial Public Class Form1
 
         If result Then
             ' Check existence of setup file
-            If File.Exists(WorkingDir & "\Delay_Uplink.set") Then
+            If File.Exists(WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_Uplink.set") Then
 
                 UPVRemote.ResetUPVErrorInfo()
                 UPVRemote.InitiateUpx("localhost")
@@ -653,7 +653,7 @@ Partial Public Class Form1
                     If File.Exists(PreconditionSignalTextBox.Text) Then
                         LoadUplinkDelaySetup = DelayMeasurement.LoadSetupPrecondition( _
                             2, MobileInCalValue, _
-                                                             DecoderCalValue, WorkingDir & "\Delay_Uplink.set", _
+                                                             DecoderCalValue, WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_Uplink.set", _
                                                              signalFile, Convert.ToDouble(DelaydBFSUpDown.Value), _
                                                              String.Empty, String.Empty, DelayFSCheckBox.Checked, _
                                                              PreconditionSignalTextBox.Text, _
@@ -668,7 +668,7 @@ Partial Public Class Form1
                 Else ' No preconditioning
 
                     LoadUplinkDelaySetup = DelayMeasurement.LoadSetup(2, MobileInCalValue, _
-                                                                DecoderCalValue, WorkingDir & "\Delay_Uplink.set", _
+                                                                DecoderCalValue, WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_Uplink.set", _
                                                                 signalFile, Convert.ToDouble(DelaydBFSUpDown.Value), _
                                                                 String.Empty, String.Empty, DelayFSCheckBox.Checked)
 

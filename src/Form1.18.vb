@@ -224,7 +224,7 @@ Partial Public Class Form1
                     ' just "C:". With no backslash, LastIndexOf returns -1 and Remove throws. This
                     ' runs only after a load without a UPV error, so a failed load keeps the
                     ' previous folder.
-                    SetupDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    SetupDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
                     'Start measurement
                     If StartCheckBox.Checked Then
@@ -274,13 +274,13 @@ Partial Public Class Form1
             ' Nothing.
             Select Case DelaySignalComboBox.SelectedIndex
                 Case 0
-                    StrSignalFile = WorkingDir & "\CSS_32k_48kHz.wav"
+                    StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_32k_48kHz.wav"
                     StrVoltageRange = "1.35 S"
                 Case 1
-                    StrSignalFile = WorkingDir & "\CSS_64k_48kHz.wav"
+                    StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_64k_48kHz.wav"
                     StrVoltageRange = "2.6 S"
                 Case 2
-                    StrSignalFile = WorkingDir & "\ef1_2nd_SWB.wav"
+                    StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "ef1_2nd_SWB.wav"
                     StrVoltageRange = "3.1 S"
             End Select
         End If
@@ -304,7 +304,7 @@ Partial Public Class Form1
 
         If ok Then
             'Check if setup file exists
-            If File.Exists(WorkingDir & "\Delay_Downlink.set") Then
+            If File.Exists(WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_Downlink.set") Then
                 'Open upx
                 UPVRemote.ResetUPVErrorInfo()
                 UPVRemote.InitiateUpx("localhost")
@@ -315,7 +315,7 @@ Partial Public Class Form1
                         Status = DelayMeasurement.LoadSetupPrecondition(1, _
                                                                         EncoderCalValue, _
                                                                         MobileOutCalValue, _
-                                                                        WorkingDir & "\Delay_Downlink.set", _
+                                                                        WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_Downlink.set", _
                                                                         StrSignalFile, _
                                                                         DelaydBFSUpDown.Value, _
                                                                         String.Empty, _
@@ -336,7 +336,7 @@ Partial Public Class Form1
                     Status = DelayMeasurement.LoadSetup(1, _
                                                         EncoderCalValue, _
                                                         MobileOutCalValue, _
-                                                        WorkingDir & "\Delay_Downlink.set", _
+                                                        WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_Downlink.set", _
                                                         StrSignalFile, _
                                                         DelaydBFSUpDown.Value, _
                                                         String.Empty, _
@@ -360,7 +360,7 @@ Partial Public Class Form1
 
             Else
                 MessageBox.Show("Setup file" & ControlChars.CrLf & _
-                               "'" & WorkingDir & "\Delay_Downlink.set" & "'" & ControlChars.CrLf & _
+                               "'" & WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_Downlink.set" & "'" & ControlChars.CrLf & _
                                "does not exist." & ControlChars.CrLf & _
                                "Open existing setup file and re-try!", _
                                "Load Setup", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -569,7 +569,7 @@ Partial Public Class Form1
                         If KeepMonitorCheckBox.Checked Then SetUPVMonitor()
                         ' Same folder trim as in BrowseDownlinkSetup. It runs only after a load
                         ' without a UPV error.
-                        SetupDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        SetupDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                         'Start measurement
                         If StartCheckBox.Checked Then
                             Calib.StartSingleMeasurement()
@@ -623,13 +623,13 @@ Partial Public Class Form1
             ' them in the combo box item order.
             Select Case DelaySignalComboBox.SelectedIndex
                 Case 0
-                    StrSignalFile = WorkingDir & "\CSS_32k_48kHz.wav"
+                    StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_32k_48kHz.wav"
                     StrVoltageRange = "1.35 S"
                 Case 1
-                    StrSignalFile = WorkingDir & "\CSS_64k_48kHz.wav"
+                    StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_64k_48kHz.wav"
                     StrVoltageRange = "2.6 S"
                 Case 2
-                    StrSignalFile = WorkingDir & "\ef1_2nd_SWB.wav"
+                    StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "ef1_2nd_SWB.wav"
                     StrVoltageRange = "3.1 S"
             End Select
 
@@ -654,7 +654,7 @@ Partial Public Class Form1
 
         If ok Then
             'Check if setup file exists
-            If File.Exists(WorkingDir & "\Delay_NetLoop.set") Then
+            If File.Exists(WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_NetLoop.set") Then
                 'Open upx
                 UPVRemote.ResetUPVErrorInfo()
                 UPVRemote.InitiateUpx("localhost")
@@ -666,7 +666,7 @@ Partial Public Class Form1
                         Status = DelayMeasurement.LoadSetupPrecondition(1, _
                                                                         MobileInCalValue, _
                                                                         MobileOutCalValue, _
-                                                                        WorkingDir & "\Delay_NetLoop.set", _
+                                                                        WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_NetLoop.set", _
                                                                         StrSignalFile, _
                                                                         DelaydBFSUpDown.Value, _
                                                                         GenFilter, _
@@ -685,7 +685,7 @@ Partial Public Class Form1
                     Status = DelayMeasurement.LoadSetup(1, _
                                                         MobileInCalValue, _
                                                         MobileOutCalValue, _
-                                                        WorkingDir & "\Delay_NetLoop.set", _
+                                                        WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_NetLoop.set", _
                                                         StrSignalFile, _
                                                         DelaydBFSUpDown.Value, _
                                                         GenFilter, _
@@ -705,7 +705,7 @@ Partial Public Class Form1
 
             Else
                 MessageBox.Show("Setup file" & ControlChars.CrLf & _
-                               "'" & WorkingDir & "\Delay_NetLoop.set" & "'" & ControlChars.CrLf & _
+                               "'" & WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_NetLoop.set" & "'" & ControlChars.CrLf & _
                                "does not exist." & ControlChars.CrLf & _
                                "Open existing setup file and re-try!", _
                                "Load Setup", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -860,7 +860,7 @@ Partial Public Class Form1
                 If KeepMonitorCheckBox.Checked Then SetUPVMonitor()
                 ' Same folder trim as in BrowseDownlinkSetup. It runs only after a load without a
                 ' UPV error.
-                SetupDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                SetupDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 'Start measurement
                 If StartCheckBox.Checked Then
                     Calib.StartSingleMeasurement()

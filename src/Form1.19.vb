@@ -28,13 +28,13 @@ Partial Public Class Form1
             ' S". A new entry in the combo box needs a case here with both values.
             Select Case DelaySignalComboBox.SelectedIndex
                 Case 0
-                    DelSignal = WorkingDir & "\CSS_32k_48kHz.wav"
+                    DelSignal = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_32k_48kHz.wav"
                     DelaySignalLength = "1.35 S"
                 Case 1
-                    DelSignal = WorkingDir & "\CSS_64k_48kHz.wav"
+                    DelSignal = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_64k_48kHz.wav"
                     DelaySignalLength = "2.6 S"
                 Case 2
-                    DelSignal = WorkingDir & "\ef1_2nd_SWB.wav"
+                    DelSignal = WorkingDir & IO.Path.DirectorySeparatorChar & "ef1_2nd_SWB.wav"
                     DelaySignalLength = "3.1 S"
             End Select
             ' A value counts as missing when it is not below the NaN sentinel. This covers the
@@ -56,7 +56,7 @@ Partial Public Class Form1
                 Success = False
             End If
             If Success Then
-                If File.Exists(WorkingDir & "\Delay_MobileLoop.set") Then
+                If File.Exists(WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_MobileLoop.set") Then
                     ' The error state is cleared before connecting, so the UPVError test further
                     ' down only reflects this load.
                     UPVRemote.ResetUPVErrorInfo()
@@ -65,7 +65,7 @@ Partial Public Class Form1
                         If File.Exists(PreconditionSignalTextBox.Text) Then
                             ' The preconditioning variant takes the same arguments as LoadSetup,
                             ' plus the preconditioning file and its level.
-                            LoadMobileLoopDelaySetup = DelayMeasurement.LoadSetupPrecondition(2, EncoderCalValue, DecoderCalValue, WorkingDir & "\Delay_MobileLoop.set", DelSignal, DelaydBFSUpDown.Value, String.Empty, String.Empty, _
+                            LoadMobileLoopDelaySetup = DelayMeasurement.LoadSetupPrecondition(2, EncoderCalValue, DecoderCalValue, WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_MobileLoop.set", DelSignal, DelaydBFSUpDown.Value, String.Empty, String.Empty, _
                             DelayFSCheckBox.Checked, PreconditionSignalTextBox.Text, PreconditiondBFSNumericUpDown.Value)
                         Else
                             ' The return value stays False from the start of the function.
@@ -75,7 +75,7 @@ Partial Public Class Form1
                             "Open existing signal file and re-try!", "Load Setup", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         End If
                     Else
-                        LoadMobileLoopDelaySetup = DelayMeasurement.LoadSetup(2, EncoderCalValue, DecoderCalValue, WorkingDir & "\Delay_MobileLoop.set", DelSignal, DelaydBFSUpDown.Value, String.Empty, String.Empty, _
+                        LoadMobileLoopDelaySetup = DelayMeasurement.LoadSetup(2, EncoderCalValue, DecoderCalValue, WorkingDir & IO.Path.DirectorySeparatorChar & "Delay_MobileLoop.set", DelSignal, DelaydBFSUpDown.Value, String.Empty, String.Empty, _
                         DelayFSCheckBox.Checked)
                     End If
                     ' Even when the load call returns True, an analyzer error overrides it and the
@@ -130,7 +130,7 @@ Partial Public Class Form1
             UPVRemote.InitiateUpx("localhost")
             ' The two channel arguments are the same numbers as in the downlink routines, in
             ' reverse order.
-            MobileLoopCalibParameters = Calib.InOutCal(WorkingDir & "\LoopCal.SET", 1, 2, Filter1, Filter2)
+            MobileLoopCalibParameters = Calib.InOutCal(WorkingDir & IO.Path.DirectorySeparatorChar & "LoopCal.SET", 1, 2, Filter1, Filter2)
             ' The connection is closed before the error check, so it is released even when the
             ' calibration failed.
             UPVRemote.CloseUpx()
@@ -170,7 +170,7 @@ Partial Public Class Form1
                         MobileInCalFileTextBox2.Text = .FileName
                         ' Keeps the folder of the chosen file as the start folder for the next
                         ' dialog. For example, "C:\Cal\in.ccl" gives "C:\Cal".
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         MobileInCalFileTextBox1.Text = ""
                         MobileInCalFileTextBox2.Text = ""
@@ -185,7 +185,7 @@ Partial Public Class Form1
                         DecoderCalFileTextBox1.Text = .FileName
                         DecoderCalFileTextBox2.Text = .FileName
                         DecoderCalFileTextBox3.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         DecoderCalFileTextBox1.Text = ""
                         DecoderCalFileTextBox2.Text = ""
@@ -200,7 +200,7 @@ Partial Public Class Form1
                         ' The curve is read from Calib after the run, so it has to be saved before
                         ' any other calibration replaces it.
                         StoreCurve(.FileName, Calib.IOCurveXValues, Calib.IOCurveYValues)
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     End If
                 End With
             Else
@@ -230,7 +230,7 @@ Partial Public Class Form1
             MessageBox.Show("Set CMU speech codec to 'Handset Low'!", "Uplink In/Out Calibration", MessageBoxButtons.OK, MessageBoxIcon.Information)
             UPVRemote.ResetUPVErrorInfo()
             UPVRemote.InitiateUpx("localhost")
-            MobileLoopCalibParameters = Calib.InOutSpeechCal(WorkingDir & "\LoopCal.SET", 1, 2, Filter1, Filter2)
+            MobileLoopCalibParameters = Calib.InOutSpeechCal(WorkingDir & IO.Path.DirectorySeparatorChar & "LoopCal.SET", 1, 2, Filter1, Filter2)
             UPVRemote.CloseUpx()
             If UPVRemote.UPVError Then
                 MessageBox.Show(UPVRemote.UPVErrorString, "UPV Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -257,7 +257,7 @@ Partial Public Class Form1
                         StoreCalFile(.FileName, MobileInCalValue, "mobile_in", Filter1)
                         MobileInCalFileTextBox1.Text = .FileName
                         MobileInCalFileTextBox2.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         MobileInCalFileTextBox1.Text = ""
                         MobileInCalFileTextBox2.Text = ""
@@ -272,7 +272,7 @@ Partial Public Class Form1
                         DecoderCalFileTextBox1.Text = .FileName
                         DecoderCalFileTextBox2.Text = .FileName
                         DecoderCalFileTextBox3.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         DecoderCalFileTextBox1.Text = ""
                         DecoderCalFileTextBox2.Text = ""
@@ -285,7 +285,7 @@ Partial Public Class Form1
                     .Filter = "Comma Separated Files (*.csv)|*.csv"
                     If .ShowDialog() = DialogResult.OK Then
                         StoreCurve(.FileName, Calib.IOCurveXValues, Calib.IOCurveYValues)
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     End If
                 End With
             Else
@@ -314,7 +314,7 @@ Partial Public Class Form1
         MessageBox.Show("Set CMU speech codec to 'Handset Low'!", "Downlink In/Out Calibration", MessageBoxButtons.OK, MessageBoxIcon.Information)
         UPVRemote.ResetUPVErrorInfo()
         UPVRemote.InitiateUpx("localhost")
-        MobileLoopCalibParameters = Calib.InOutCal(WorkingDir & "\LoopCal.SET", 2, 1, Filter1, Filter2)
+        MobileLoopCalibParameters = Calib.InOutCal(WorkingDir & IO.Path.DirectorySeparatorChar & "LoopCal.SET", 2, 1, Filter1, Filter2)
         ' The connection is closed before the error check, so it is released on failure too.
         UPVRemote.CloseUpx()
         If UPVRemote.UPVError Then
@@ -345,7 +345,7 @@ Partial Public Class Form1
                     EncoderCalFileTextBox2.Text = .FileName
                     ' The folder of the saved file becomes the start folder for the mobile output
                     ' dialog.
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 Else
                     EncoderCalFileTextBox1.Text = ""
                     EncoderCalFileTextBox2.Text = ""
@@ -359,7 +359,7 @@ Partial Public Class Form1
                     StoreCalFile(.FileName, MobileOutCalValue, "mobile_out")
                     MobileOutCalFileTextBox1.Text = .FileName
                     MobileOutCalFileTextBox2.Text = .FileName
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 Else
                     MobileOutCalFileTextBox1.Text = ""
                     MobileOutCalFileTextBox2.Text = ""
@@ -384,7 +384,7 @@ Partial Public Class Form1
         MessageBox.Show("Set CMU speech codec to 'Handset Low'!", "Downlink In/Out Calibration", MessageBoxButtons.OK, MessageBoxIcon.Information)
         UPVRemote.ResetUPVErrorInfo()
         UPVRemote.InitiateUpx("localhost")
-        MobileLoopCalibParameters = Calib.InOutSpeechCal(WorkingDir & "\LoopCal.SET", 2, 1, Filter1, Filter2)
+        MobileLoopCalibParameters = Calib.InOutSpeechCal(WorkingDir & IO.Path.DirectorySeparatorChar & "LoopCal.SET", 2, 1, Filter1, Filter2)
         UPVRemote.CloseUpx()
         If UPVRemote.UPVError Then
             MessageBox.Show(UPVRemote.UPVErrorString, "UPV Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -409,7 +409,7 @@ Partial Public Class Form1
                     StoreCalFile(.FileName, EncoderCalValue, "encoder")
                     EncoderCalFileTextBox1.Text = .FileName
                     EncoderCalFileTextBox2.Text = .FileName
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 Else
                     EncoderCalFileTextBox1.Text = ""
                     EncoderCalFileTextBox2.Text = ""
@@ -423,7 +423,7 @@ Partial Public Class Form1
                     StoreCalFile(.FileName, MobileOutCalValue, "mobile_out")
                     MobileOutCalFileTextBox1.Text = .FileName
                     MobileOutCalFileTextBox2.Text = .FileName
-                    CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 Else
                     MobileOutCalFileTextBox1.Text = ""
                     MobileOutCalFileTextBox2.Text = ""

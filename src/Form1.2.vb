@@ -23,13 +23,13 @@ Partial Public Class Form1
 
 #Region "Constants, Variables, Properties"
 	''' <summary>
-	''' UplinkSetupFile below is built from this path at compile time, so changing it moves that
-	''' file as well.
+	''' Form1_Load replaces this default with ApplicationFolder(). UplinkSetupFile below is built
+	''' from the default when the form is created, so it does not follow that change.
 	''' </summary>
-	Const ProgramDir As String = "C:\Program Files\Bellefen&Prisator\1GA62"
-    Const WorkingDir As String = "D:\UPV\1GA62"
+	Dim ProgramDir As String = "C:\Program Files\Bellefen&Prisator\1GA62"
+    Shared ReadOnly WorkingDir As String = LocalRoot("D:\UPV\1GA62")
 
-	Const UplinkSetupFile As String = ProgramDir & "\UplinkSetupFile.txt"
+	Dim UplinkSetupFile As String = ProgramDir & IO.Path.DirectorySeparatorChar & "UplinkSetupFile.txt"
 
 	Dim CurrentDirectory As String
 

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Interop.Upx
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
@@ -20,7 +19,7 @@ Partial Public Class Form1
         ' run.
         ResetUPVErrorInfo()
         InitiateUpx("localhost")
-        Dim Result As CMUCalFunctions.ValuePair = Calib.InOutCal(WorkingDir & "\LoopCal.SET", 1, 1, MobileInCalFilter, MobileOutCalFilter)
+        Dim Result As CMUCalFunctions.ValuePair = Calib.InOutCal(WorkingDir & IO.Path.DirectorySeparatorChar & "LoopCal.SET", 1, 1, MobileInCalFilter, MobileOutCalFilter)
         ' CloseUpx runs before any result or save dialog is shown, so the connection is not
         ' held open while the user answers dialogs.
         CloseUpx()
@@ -57,7 +56,7 @@ Partial Public Class Form1
                         ' Keeps the folder of the saved file for the next dialog. For example,
                         ' "C:\Cal\enc.ccl" has its last backslash at index 6, and removing the
                         ' 8 characters from there leaves "C:\Cal".
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         ' Cancelling clears only the file name boxes. The measured value stays
                         ' in MobileInCalValue and its text boxes, so value and file can
@@ -76,7 +75,7 @@ Partial Public Class Form1
                         StoreCalFile(.FileName, MobileOutCalValue, "mobile_out")
                         MobileOutCalFileTextBox1.Text = .FileName
                         MobileOutCalFileTextBox2.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         MobileOutCalFileTextBox1.Text = ""
                         MobileOutCalFileTextBox2.Text = ""
@@ -99,7 +98,7 @@ Partial Public Class Form1
         MessageBox.Show("Set CMU speech codec to 'Loopback'!", "Network Loop In/Out Calibration", MessageBoxButtons.OK, MessageBoxIcon.Information)
         ResetUPVErrorInfo()
         InitiateUpx("localhost")
-        Dim Result As CMUCalFunctions.ValuePair = Calib.InOutSpeechCal(WorkingDir & "\LoopCal.SET", 1, 1, MobileInCalFilter, MobileOutCalFilter)
+        Dim Result As CMUCalFunctions.ValuePair = Calib.InOutSpeechCal(WorkingDir & IO.Path.DirectorySeparatorChar & "LoopCal.SET", 1, 1, MobileInCalFilter, MobileOutCalFilter)
         CloseUpx()
         If UPVError Then
             MessageBox.Show(UPVErrorString, "UPV Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -124,7 +123,7 @@ Partial Public Class Form1
                         StoreCalFile(.FileName, MobileInCalValue, "mobile_in")
                         MobileInCalFileTextBox1.Text = .FileName
                         MobileInCalFileTextBox2.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         MobileInCalFileTextBox1.Text = ""
                         MobileInCalFileTextBox2.Text = ""
@@ -138,7 +137,7 @@ Partial Public Class Form1
                         StoreCalFile(.FileName, MobileOutCalValue, "mobile_out")
                         MobileOutCalFileTextBox1.Text = .FileName
                         MobileOutCalFileTextBox2.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         MobileOutCalFileTextBox1.Text = ""
                         MobileOutCalFileTextBox2.Text = ""
@@ -158,7 +157,7 @@ Partial Public Class Form1
         MessageBox.Show("Set CMU speech codec to 'Codec Cal.'!", "Mobile Loop In/Out Calibration", MessageBoxButtons.OK, MessageBoxIcon.Information)
         ResetUPVErrorInfo()
         InitiateUpx("localhost")
-        Dim Result As CMUCalFunctions.ValuePair = Calib.InOutCal(WorkingDir & "\LoopCal.SET", 2, 2, "", "")
+        Dim Result As CMUCalFunctions.ValuePair = Calib.InOutCal(WorkingDir & IO.Path.DirectorySeparatorChar & "LoopCal.SET", 2, 2, "", "")
         CloseUpx()
         If UPVError Then
             MessageBox.Show(UPVErrorString, "UPV Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -184,7 +183,7 @@ Partial Public Class Form1
                         StoreCalFile(.FileName, EncoderCalValue, "encoder")
                         EncoderCalFileTextBox1.Text = .FileName
                         EncoderCalFileTextBox2.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         EncoderCalFileTextBox1.Text = ""
                         EncoderCalFileTextBox2.Text = ""
@@ -199,7 +198,7 @@ Partial Public Class Form1
                         DecoderCalFileTextBox1.Text = .FileName
                         DecoderCalFileTextBox2.Text = .FileName
                         DecoderCalFileTextBox3.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         DecoderCalFileTextBox1.Text = ""
                         DecoderCalFileTextBox2.Text = ""
@@ -219,7 +218,7 @@ Partial Public Class Form1
         MessageBox.Show("Set CMU speech codec to 'Codec Cal.'!", "Mobile Loop In/Out Calibration", MessageBoxButtons.OK, MessageBoxIcon.Information)
         ResetUPVErrorInfo()
         InitiateUpx("localhost")
-        Dim Result As CMUCalFunctions.ValuePair = Calib.InOutSpeechCal(WorkingDir & "\LoopCal.SET", 2, 2, "", "")
+        Dim Result As CMUCalFunctions.ValuePair = Calib.InOutSpeechCal(WorkingDir & IO.Path.DirectorySeparatorChar & "LoopCal.SET", 2, 2, "", "")
         CloseUpx()
         If UPVError Then
             MessageBox.Show(UPVErrorString, "UPV Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -245,7 +244,7 @@ Partial Public Class Form1
                         StoreCalFile(.FileName, EncoderCalValue, "encoder")
                         EncoderCalFileTextBox1.Text = .FileName
                         EncoderCalFileTextBox2.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         EncoderCalFileTextBox1.Text = ""
                         EncoderCalFileTextBox2.Text = ""
@@ -260,7 +259,7 @@ Partial Public Class Form1
                         DecoderCalFileTextBox1.Text = .FileName
                         DecoderCalFileTextBox2.Text = .FileName
                         DecoderCalFileTextBox3.Text = .FileName
-                        CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                        CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                     Else
                         DecoderCalFileTextBox1.Text = ""
                         DecoderCalFileTextBox2.Text = ""
@@ -312,7 +311,7 @@ Partial Public Class Form1
                             "cdma2000: Set 'Voice Coder' to '8k Enhanced (Low)'!", "EncoderCalibration", MessageBoxButtons.OK, MessageBoxIcon.Information)
             ResetUPVErrorInfo()
             InitiateUpx("localhost")
-            Level = Calib.MobileInputSpeechCal(WorkingDir & "\UplinkSpeechCal.SET", DecoderCalValue, InCalFilter, NetLevelNumericUpDown.Value)
+            Level = Calib.MobileInputSpeechCal(WorkingDir & IO.Path.DirectorySeparatorChar & "UplinkSpeechCal.SET", DecoderCalValue, InCalFilter, NetLevelNumericUpDown.Value)
             CloseUpx()
             If UPVError Then
                 MessageBox.Show(UPVErrorString, "UPV Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -336,7 +335,7 @@ Partial Public Class Form1
                             MobileInCalFileTextBox1.Text = .FileName
                             MobileInCalFileTextBox2.Text = .FileName
                             MobileInCalFilter = InCalFilter
-                            CalibDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                            CalibDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                         Else
                             MobileInCalFileTextBox1.Text = ""
                             MobileInCalFileTextBox2.Text = ""

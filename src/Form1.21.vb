@@ -23,7 +23,7 @@ Partial Public Class Form1
 
         Try
             'get degraded signal path
-            Dim SignalPath As String = SignalDataGrid(SignalTableRow, 6) & "\" & SignalDataGrid(SignalTableRow, 2) & ".wav"
+            Dim SignalPath As String = SignalDataGrid(SignalTableRow, 6) & IO.Path.DirectorySeparatorChar & SignalDataGrid(SignalTableRow, 2) & ".wav"
             If StoreCheckBox.Checked Then
                 DegradedPath = DegradedFolderTextBox.Text
             Else
@@ -593,6 +593,41 @@ Partial Public Class Form1
     'Purpose: delete all selected rows from signal table
     'output: Signal table, identified by index is secondary identifier, 
     'primary identifier is column called Select
+    ''' <summary>
+    ''' Asks the user to confirm the folder for degraded signals before a run stores them, and
+    ''' creates the folder when it is missing. No unticks Store, so the run goes on without storing.
+    ''' </summary>
+    Private Sub ConfirmSaveDegraded()
+        If MessageBox.Show("Degraded signals will be stored in" & vbCrLf & "'" & DegradedFolderTextBox.Text & "'." & vbCrLf & _
+                           "Do you want to store them there?", "Store Degraded Signals", _
+                           MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+            If Not IO.Directory.Exists(DegradedFolderTextBox.Text) Then
+                IO.Directory.CreateDirectory(DegradedFolderTextBox.Text)
+            End If
+        Else
+            StoreCheckBox.Checked = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Fills ElapsedTime of each row with the seconds since the first row of the series, from the
+    ''' rows' Time column. Slots of runs that did not complete are Nothing and are skipped.
+    ''' </summary>
+    Private Sub CalculateElapsedTime(ByVal Rows() As DataRow)
+        Dim StartTime As Date
+        Dim HasStart As Boolean = False
+        If Rows Is Nothing Then Exit Sub
+        For Each Row As DataRow In Rows
+            If Row IsNot Nothing AndAlso Not IsDBNull(Row("Time")) Then
+                If Not HasStart Then
+                    StartTime = CDate(Row("Time"))
+                    HasStart = True
+                End If
+                Row("ElapsedTime") = CDate(Row("Time")).Subtract(StartTime).TotalSeconds
+            End If
+        Next
+    End Sub
+
     Private Sub ClearSelectedSignals()
         Dim SelectedRows As Integer()
 
@@ -652,7 +687,7 @@ Partial Public Class Form1
                 SourceSignalStructure.WriteXml(.FileName)
                 ' Only the folder is remembered for the next dialog: everything from the last
                 ' backslash on is removed. For example, D:\Lists\set1.sgn becomes D:\Lists.
-                SignalListDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                SignalListDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
             End If
         End With
     End Sub

@@ -44,7 +44,7 @@ Partial Public Class Form1
                     ' Keeps only the folder so the next dialog opens there. For "C:\Data\list.sgn"
                     ' the text from the last backslash on is removed, leaving "C:\Data". It runs
                     ' only after a file was chosen and read.
-                    SignalListDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    SignalListDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 End If
             End With
         End If
@@ -78,7 +78,7 @@ Partial Public Class Form1
                     Next
                     XMLData.Tables("Signal").Rows.Add(NewRow)
                 Next
-                SignalListDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                SignalListDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
             End If
         End With
     End Sub
@@ -117,7 +117,7 @@ Partial Public Class Form1
 
                 ' WriteXml replaces any existing file of that name with the copied tables.
                 TempXMLData.WriteXml(.FileName)
-                ResultDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                ResultDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
             End If
         End With
     End Sub
@@ -152,7 +152,7 @@ Partial Public Class Form1
                 Next
 
                 TempXMLData.WriteXml(.FileName)
-                ResultDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                ResultDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
             End If
         End With
     End Sub
@@ -196,7 +196,7 @@ Partial Public Class Form1
                         Next
                         XMLData.Tables("Result").Rows.Add(NewRow)
                     Next
-                    ResultDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    ResultDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 End If
             End With
         End If
@@ -240,7 +240,7 @@ Partial Public Class Form1
                         Next
                         XMLData.Tables("DelayResult").Rows.Add(NewRow)
                     Next
-                    ResultDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    ResultDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 End If
             End With
         End If
@@ -281,7 +281,7 @@ Partial Public Class Form1
                     Next
                     XMLData.Tables("Result").Rows.Add(NewRow)
                 Next
-                ResultDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                ResultDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
             End If
         End With
     End Sub
@@ -321,7 +321,7 @@ Partial Public Class Form1
                     Next
                     XMLData.Tables("DelayResult").Rows.Add(NewRow)
                 Next
-                ResultDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                ResultDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
             End If
         End With
     End Sub

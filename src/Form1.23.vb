@@ -129,7 +129,7 @@ Partial Public Class Form1
                     FileClose(1)
 
                     'Get directory name
-                    ExportDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    ExportDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 End If
             End With
 
@@ -258,7 +258,7 @@ Partial Public Class Form1
                     FileClose(1)
 
                     'Get directory name
-                    ExportDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    ExportDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 End If
             End With
 
@@ -368,7 +368,7 @@ Partial Public Class Form1
                     FileClose(1)
 
                     'Get directory name
-                    ExportDir = .FileName.Remove(.FileName.LastIndexOf("\"), .FileName.Length - .FileName.LastIndexOf("\"))
+                    ExportDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 End If
             End With
 
@@ -383,6 +383,9 @@ Partial Public Class Form1
         End Try
 
     End Sub 'ExportDelayResults
+
+    Private Sub ExportSelectedDelayResults()
+    End Sub 'ExportSelectedDelayResults
 #End Region 'Subs
 
 End Class 'Form1

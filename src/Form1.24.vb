@@ -37,6 +37,38 @@ Partial Public Class Form1
         Return Result
     End Function
 
+    ''' <summary>
+    ''' Sends one command to the analyzer and shows an error dialog when the remote call reports an
+    ''' error; the twin of UPVQuery. An Abort answer sets Abort.
+    ''' </summary>
+    Private Sub UPVCommand(ByVal Command As String)
+        UPVRemote.UPVCommand2(Command)
+        Application.DoEvents()
+        If UPVRemote.UPVError Then
+            Dim ErrorMessage As UPVErrorMessage = New UPVErrorMessage()
+            ErrorMessage.CommandText = Command
+            ErrorMessage.MessageText = UPVRemote.UPVErrorString
+            If ErrorMessage.ShowDialog() = DialogResult.Abort Then
+                Abort = True
+            End If
+            ErrorMessage = Nothing
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Sends the Monitor tab's state to the analyzer in the session that is already open: monitor
+    ''' on or off, the source, the outputs used and their gain. Loading a setup overwrites the
+    ''' analyzer's monitor settings, so the loaders call this afterwards when Keep Monitor is ticked.
+    ''' </summary>
+    Private Sub SetUPVMonitor()
+        UPVCommand("SYSTem:MONitor:STATe " & IIf(MonitorOnRadioButton.Checked, "ON", "OFF"))
+        UPVCommand("SYSTem:MONitor:SOURce " & IIf(GeneratorRadioButton.Checked, "GEN", "ANLR"))
+        UPVCommand("SYSTem:MONitor:SPEaker " & IIf(SpeakerCheckBox.Checked, "ON", "OFF"))
+        UPVCommand("SYSTem:MONitor:HEADphones " & IIf(HeadphonesCheckBox.Checked, "ON", "OFF"))
+        UPVCommand("SYSTem:MONitor:AUXout " & IIf(AnlgAuxOutCheckBox.Checked, "ON", "OFF"))
+        UPVCommand("SYSTem:MONitor:GAIN " & VolumeTrackBar.Value & " DB")
+    End Sub
+
     Private Sub ClearDelayResults()
         DelayResultTextBox.Clear()
         SNTextBox.Clear()
@@ -281,6 +313,8 @@ Partial Public Class Form1
                     Dir = "C:\Program Files" & DirC
                 ElseIf Directory.Exists("C:\Program Files (x86)" & DirC) Then
                     Dir = "C:\Program Files (x86)" & DirC
+                ElseIf Directory.Exists(IO.Path.GetDirectoryName(GetType(Form1).Assembly.Location)) Then
+                    Dir = IO.Path.GetDirectoryName(GetType(Form1).Assembly.Location)
                 Else
                     Dir = String.Empty
                     MessageBox.Show("Program files directory not found." & vbCrLf & "'" & Dir & "'", Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -293,6 +327,16 @@ Partial Public Class Form1
             MessageBox.Show("Error during determination of program files directory.", Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
         Return Dir
+    End Function
+
+    ''' <summary>
+    ''' Drive-letter roots stay as they are on Windows. Elsewhere the drive letter is dropped and
+    ''' the rest is placed under the user's home folder, so "D:\UPV\1GA62" becomes ~/UPV/1GA62.
+    ''' </summary>
+    Shared Function LocalRoot(ByVal WindowsPath As String) As String
+        If IO.Path.DirectorySeparatorChar = "\"c Then Return WindowsPath
+        Return IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), _
+                               WindowsPath.Substring(3).Replace("\"c, IO.Path.DirectorySeparatorChar))
     End Function
 
     Private Sub FT_Analysis(ByVal FileName As String, ByVal SetupName As String)
@@ -385,11 +429,11 @@ Partial Public Class Form1
         ' The checked CS or MS button picks the matching picture; when neither is checked, the IA
         ' variant is shown.
         If CSRadioButton1.Checked = True Then
-            ShowSchematic("Uplink Measurement", ProgramDir & "\uplink.gif")
+            ShowSchematic("Uplink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "uplink.gif")
         ElseIf MSRadioButton1.Checked = True Then
-            ShowSchematic("Uplink Measurement", ProgramDir & "\uplink_MS.tif")
+            ShowSchematic("Uplink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "uplink_MS.tif")
         Else
-            ShowSchematic("Uplink Measurement", ProgramDir & "\Uplink_IA.tif")
+            ShowSchematic("Uplink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "Uplink_IA.tif")
         End If
     End Sub
 
@@ -397,71 +441,71 @@ Partial Public Class Form1
         ' The instruction text file follows the same CS, MS and otherwise IA choice as the
         ' schematic for this measurement.
         If CSRadioButton1.Checked = True Then
-            ShowInstructions("Uplink Measurement", ProgramDir & "\uplink.txt")
+            ShowInstructions("Uplink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "uplink.txt")
         ElseIf MSRadioButton1.Checked = True Then
-            ShowInstructions("Uplink Measurement", ProgramDir & "\uplink_MS.txt")
+            ShowInstructions("Uplink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "uplink_MS.txt")
         Else
-            ShowInstructions("Uplink Measurement", ProgramDir & "\uplink_IA.txt")
+            ShowInstructions("Uplink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "uplink_IA.txt")
         End If
     End Sub
 
     Private Sub ShowDownlinkSchematicButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If CSRadioButton2.Checked = True Then
-            ShowSchematic("Downlink Measurement", ProgramDir & "\downlink.gif")
+            ShowSchematic("Downlink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "downlink.gif")
         ElseIf MSRadioButton2.Checked = True Then
-            ShowSchematic("Downlink Measurement", ProgramDir & "\downlink_MS.tif")
+            ShowSchematic("Downlink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "downlink_MS.tif")
         Else
-            ShowSchematic("Downlink Measurement", ProgramDir & "\Downlink_IA.tif")
+            ShowSchematic("Downlink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "Downlink_IA.tif")
         End If
     End Sub
 
     Private Sub ShowDownlinkInstructionsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If CSRadioButton2.Checked = True Then
-            ShowInstructions("Downlink Measurement", ProgramDir & "\downlink.txt")
+            ShowInstructions("Downlink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "downlink.txt")
         ElseIf MSRadioButton2.Checked = True Then
-            ShowInstructions("Downlink Measurement", ProgramDir & "\downlink_MS.txt")
+            ShowInstructions("Downlink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "downlink_MS.txt")
         Else
-            ShowInstructions("Downlink Measurement", ProgramDir & "\downlink_IA.txt")
+            ShowInstructions("Downlink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "downlink_IA.txt")
         End If
     End Sub
 
     Private Sub ShowNetworkLoopSchematicButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowNetworkLoopSchematicButton.Click
         If CSRadioButton3.Checked = True Then
-            ShowSchematic("Network Loop Measurement", ProgramDir & "\netloop.gif")
+            ShowSchematic("Network Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "netloop.gif")
         ElseIf MSRadioButton3.Checked = True Then
-            ShowSchematic("Network Loop Measurement", ProgramDir & "\netloop_MS.tif")
+            ShowSchematic("Network Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "netloop_MS.tif")
         Else
-            ShowSchematic("Network Loop Measurement", ProgramDir & "\NetLoop_IA.tif")
+            ShowSchematic("Network Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "NetLoop_IA.tif")
         End If
     End Sub
 
     Private Sub ShowNetworkLoopInstructionsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowNetworkLoopInstructionsButton.Click
         If CSRadioButton3.Checked = True Then
-            ShowInstructions("Network Loop Measurement", ProgramDir & "\netloop.txt")
+            ShowInstructions("Network Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "netloop.txt")
         ElseIf MSRadioButton3.Checked = True Then
-            ShowInstructions("Network Loop Measurement", ProgramDir & "\netloop_MS.txt")
+            ShowInstructions("Network Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "netloop_MS.txt")
         Else
-            ShowInstructions("Network Loop Measurement", ProgramDir & "\netloop_IA.txt")
+            ShowInstructions("Network Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "netloop_IA.txt")
         End If
     End Sub
 
     Private Sub ShowMobileLoopSchematicButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowMobileLoopSchematicButton.Click
         If CSRadioButton4.Checked = True Then
-            ShowSchematic("Mobile Loop Measurement", ProgramDir & "\mobileloop.gif")
+            ShowSchematic("Mobile Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "mobileloop.gif")
         ElseIf MSRadioButton4.Checked = True Then
-            ShowSchematic("Mobile Loop Measurement", ProgramDir & "\mobileloop_MS.tif")
+            ShowSchematic("Mobile Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "mobileloop_MS.tif")
         Else
-            ShowSchematic("Mobile Loop Measurement", ProgramDir & "\MobileLoop_IA.tif")
+            ShowSchematic("Mobile Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "MobileLoop_IA.tif")
         End If
     End Sub
 
     Private Sub ShowMobileLoopInstructionsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowMobileLoopInstructionsButton.Click
         If CSRadioButton4.Checked = True Then
-            ShowInstructions("Mobile Loop Measurement", ProgramDir & "\mobileloop.txt")
+            ShowInstructions("Mobile Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "mobileloop.txt")
         ElseIf MSRadioButton4.Checked = True Then
-            ShowInstructions("Mobile Loop Measurement", ProgramDir & "\mobileloop_MS.txt")
+            ShowInstructions("Mobile Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "mobileloop_MS.txt")
         Else
-            ShowInstructions("Mobile Loop Measurement", ProgramDir & "\mobileloop_IA.txt")
+            ShowInstructions("Mobile Loop Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "mobileloop_IA.txt")
         End If
     End Sub
 

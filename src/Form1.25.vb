@@ -23,8 +23,8 @@ Partial Public Class Form1
     End Structure
 
     ''' <summary>
-    ''' Chooses which rows a report covers: rows marked in the Select column, rows selected in the
-    ''' grid, or every row.
+    ''' Chooses which rows a report covers: the row marked as the grid's current row, the rows
+    ''' selected in the Select column, or every row.
     ''' </summary>
     Private Enum ReportMode
         Marked = 0
@@ -332,6 +332,9 @@ Partial Public Class Form1
 
     Private Sub MenuItem44_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem44.Click
         CheckAllDelayResults()
+    End Sub
+
+    Private Sub RunDelayMeasurements()
     End Sub
 
 #End Region

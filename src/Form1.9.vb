@@ -784,7 +784,7 @@ Partial Public Class Form1
         Me.DegradedFolderTextBox.Name = "DegradedFolderTextBox"
         Me.DegradedFolderTextBox.Size = New System.Drawing.Size(264, 21)
         Me.DegradedFolderTextBox.TabIndex = 1
-        Me.DegradedFolderTextBox.Text = "D:\UPV\Degraded"
+        Me.DegradedFolderTextBox.Text = LocalRoot("D:\UPV\Degraded")
         '
         'WeightingGroupBox
         '
