@@ -1,6 +1,6 @@
 Imports System.IO
 Imports Upx
-Imports SELDANOR.DRAROTIA.Tabellen.TableCollection
+Imports SELDANOR.DRAROTIA.GA62_WithDelay.TableCollection
 
 Public Class DelayMeasurementFunctions
 

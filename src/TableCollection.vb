@@ -4,6 +4,238 @@ Option Explicit On
 Partial Public Class TableCollection
     Inherits Global.System.Data.DataSet
     
+    Public Sub New()
+        MyBase.New
+        Me.BeginInit
+        Me.InitClass
+        Me.EndInit
+    End Sub
+    
+    ''' <summary>
+    ''' Both relations are made without constraints, so a result row may carry an identifier that no
+    ''' statistics row has, and two statistics rows may share one.
+    ''' </summary>
+    Private Sub InitClass()
+        Me.DataSetName = "TableCollection"
+        MyBase.Tables.Add(New SignalDataTable)
+        MyBase.Tables.Add(New ResultDataTable)
+        MyBase.Tables.Add(New StatisticsDataTable)
+        MyBase.Tables.Add(New DelayResultDataTable)
+        MyBase.Tables.Add(New DelayStatisticsDataTable)
+        MyBase.Tables.Add(New DelayCheckDataTable)
+        Me.Relations.Add(New Global.System.Data.DataRelation("StatisticsResult", Me.Tables("Statistics").Columns("AverageIdentifier"), Me.Tables("Result").Columns("AverageIdentifier"), False))
+        Me.Relations.Add(New Global.System.Data.DataRelation("DelayStatisticsDelayResult", Me.Tables("DelayStatistics").Columns("AverageIdentifier"), Me.Tables("DelayResult").Columns("AverageIdentifier"), False))
+    End Sub
+    
+    Public Delegate Sub DelayCheckRowChangeEventHandler(ByVal sender As Object, ByVal e As DelayCheckRowChangeEvent)
+    
+    '''<summary>
+    '''Represents the strongly named DataTable class.
+    '''</summary>
+    Partial Public Class SignalDataTable
+        Inherits Global.System.Data.DataTable
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "Signal"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Private Sub InitClass()
+            Me.Columns.Add(New Global.System.Data.DataColumn("No", GetType(Integer), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Select", GetType(Boolean), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Name", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Length", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Level", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("PeakToFS", GetType(Boolean), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("FolderPath", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+        End Sub
+        
+    End Class
+    
+    '''<summary>
+    '''Represents the strongly named DataTable class.
+    '''</summary>
+    Partial Public Class ResultDataTable
+        Inherits Global.System.Data.DataTable
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "Result"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Public Function NewResultRow() As ResultRow
+            Return CType(Me.NewRow,ResultRow)
+        End Function
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New ResultRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(ResultRow)
+        End Function
+        
+        Private Sub InitClass()
+            Me.Columns.Add(New Global.System.Data.DataColumn("No", GetType(Integer), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Measurement", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Band", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Direction", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Signal", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Normalize", GetType(Boolean), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("MOS", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Gain", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Length", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("RefLevel", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("DegLevel", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Attenuation", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("AvgDelay", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("SNRRef", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("SNRDeg", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("RefSpRatio", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("DegSpRatio", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("MinDelay", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("MaxDelay", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("DegradedFile", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("AverageIdentifier", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("ElapsedTime", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Time", GetType(Date), Nothing, Global.System.Data.MappingType.Element))
+        End Sub
+        
+    End Class
+    
+    '''<summary>
+    '''Represents the strongly named DataTable class.
+    '''</summary>
+    Partial Public Class StatisticsDataTable
+        Inherits Global.System.Data.DataTable
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "Statistics"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New StatisticsRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(StatisticsRow)
+        End Function
+        
+        Private Sub InitClass()
+            Me.Columns.Add(New Global.System.Data.DataColumn("No", GetType(Integer), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Select", GetType(Boolean), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Measurement", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Band", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Direction", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Signal", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Length", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("MOSAverage", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("MOSMax", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("MOSMin", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("DelayAverage", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("DelayMax", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("DelayMin", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("AverageIdentifier", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("SignalAverageIdentifier", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+        End Sub
+        
+    End Class
+    
+    '''<summary>
+    '''Represents the strongly named DataTable class.
+    '''</summary>
+    Partial Public Class DelayResultDataTable
+        Inherits Global.System.Data.DataTable
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "DelayResult"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Public Function NewDelayResultRow() As DelayResultRow
+            Return CType(Me.NewRow,DelayResultRow)
+        End Function
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New DelayResultRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(DelayResultRow)
+        End Function
+        
+        Private Sub InitClass()
+            Me.Columns.Add(New Global.System.Data.DataColumn("No", GetType(Integer), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Direction", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Signal", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Length", GetType(Long), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("SpeedFactor", GetType(Long), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("SubtractDelay", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Time", GetType(Date), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Delay", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("SignalToNoise", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("CrossCorrelationFile", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("AverageIdentifier", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("ElapsedTime", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+        End Sub
+        
+    End Class
+    
+    '''<summary>
+    '''Represents the strongly named DataTable class.
+    '''</summary>
+    Partial Public Class DelayStatisticsDataTable
+        Inherits Global.System.Data.DataTable
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "DelayStatistics"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New DelayStatisticsRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(DelayStatisticsRow)
+        End Function
+        
+        Private Sub InitClass()
+            Me.Columns.Add(New Global.System.Data.DataColumn("No", GetType(Integer), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Select", GetType(Boolean), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Direction", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Signal", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("Length", GetType(Long), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("SpeedFactor", GetType(Long), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("SubtractDelay", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("StartTime", GetType(Date), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("EndTime", GetType(Date), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("DelayAverage", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("DelayMax", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("DelayMin", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("SNMax", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("SNMin", GetType(Double), Nothing, Global.System.Data.MappingType.Element))
+            Me.Columns.Add(New Global.System.Data.DataColumn("AverageIdentifier", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+        End Sub
+        
+    End Class
+    
     Partial Public Class DelayCheckDataTable
         Inherits Global.System.Data.DataTable
         Implements Global.System.Collections.IEnumerable
@@ -81,6 +313,86 @@ Partial Public Class TableCollection
         Private columnTotalVerdict As Global.System.Data.DataColumn
         
         Private columnAverageIdentifier As Global.System.Data.DataColumn
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "DelayCheck"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Friend ReadOnly Property DirectionColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnDirection
+            End Get
+        End Property
+        
+        Friend ReadOnly Property SignalColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnSignal
+            End Get
+        End Property
+        
+        Friend ReadOnly Property CountColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnCount
+            End Get
+        End Property
+        
+        Friend ReadOnly Property LengthColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnLength
+            End Get
+        End Property
+        
+        Friend ReadOnly Property SpeedFactorColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnSpeedFactor
+            End Get
+        End Property
+        
+        Friend ReadOnly Property SubtractDelayColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnSubtractDelay
+            End Get
+        End Property
+        
+        Friend ReadOnly Property StartTimeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStartTime
+            End Get
+        End Property
+        
+        Friend ReadOnly Property EndTimeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnEndTime
+            End Get
+        End Property
+        
+        Friend ReadOnly Property MaximumColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnMaximum
+            End Get
+        End Property
+        
+        Friend ReadOnly Property MaximumUpperlimitColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnMaximumUpperlimit
+            End Get
+        End Property
+        
+        Friend ReadOnly Property CheckMaximumColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnCheckMaximum
+            End Get
+        End Property
+        
+        Friend ReadOnly Property MaximumVerdictColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnMaximumVerdict
+            End Get
+        End Property
         
         ''' <summary>
         ''' Returns the cached field, not a lookup by name. It is only valid after InitClass or
@@ -881,6 +1193,89 @@ Partial Public Class TableCollection
         Public Sub SetPercentileNull()
             Me(Me.tableDelayCheck.PercentileColumn) = Global.System.Convert.DBNull
         End Sub
+        
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    <Global.System.Diagnostics.DebuggerStepThrough()>  _
+    Partial Public Class ResultRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    <Global.System.Diagnostics.DebuggerStepThrough()>  _
+    Partial Public Class StatisticsRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    <Global.System.Diagnostics.DebuggerStepThrough()>  _
+    Partial Public Class DelayResultRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    <Global.System.Diagnostics.DebuggerStepThrough()>  _
+    Partial Public Class DelayStatisticsRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+    End Class
+    
+    '''<summary>
+    '''Row event argument class
+    '''</summary>
+    <Global.System.Diagnostics.DebuggerStepThrough()>  _
+    Public Class DelayCheckRowChangeEvent
+        Inherits Global.System.EventArgs
+        
+        Private eventRow As DelayCheckRow
+        
+        Private eventAction As Global.System.Data.DataRowAction
+        
+        Public Sub New(ByVal row As DelayCheckRow, ByVal action As Global.System.Data.DataRowAction)
+            MyBase.New
+            Me.eventRow = row
+            Me.eventAction = action
+        End Sub
+        
+        Public ReadOnly Property Row() As DelayCheckRow
+            Get
+                Return Me.eventRow
+            End Get
+        End Property
+        
+        Public ReadOnly Property Action() As Global.System.Data.DataRowAction
+            Get
+                Return Me.eventAction
+            End Get
+        End Property
         
     End Class
     
