@@ -732,6 +732,10 @@ Partial Public Class Form1
         Me.ResultsDataGrid.Name = "ResultsDataGrid"
         Me.ResultsDataGrid.Size = New System.Drawing.Size(784, 347)
         Me.ResultsDataGrid.TabIndex = 0
+        ' Mono refuses two table styles with the same (still empty) mapping name, so the names
+        ' are set before the styles are added.
+        Me.DataGridTableStyle2.MappingName = "Statistics"
+        Me.DataGridTableStyle5.MappingName = "Result"
         Me.ResultsDataGrid.TableStyles.AddRange(New System.Windows.Forms.DataGridTableStyle() {Me.DataGridTableStyle2, Me.DataGridTableStyle5})
         Me.ToolTip1.SetToolTip(Me.ResultsDataGrid, "List of results")
         '

@@ -332,6 +332,10 @@ Partial Public Class Form1
         Me.DelayResultDataGrid.Name = "DelayResultDataGrid"
         Me.DelayResultDataGrid.Size = New System.Drawing.Size(784, 347)
         Me.DelayResultDataGrid.TabIndex = 2
+        ' Mono refuses two table styles with the same (still empty) mapping name, so the names
+        ' are set before the styles are added.
+        Me.DataGridTableStyle4.MappingName = "DelayStatistics"
+        Me.DataGridTableStyle1.MappingName = "DelayResult"
         Me.DelayResultDataGrid.TableStyles.AddRange(New System.Windows.Forms.DataGridTableStyle() {Me.DataGridTableStyle4, Me.DataGridTableStyle1})
         Me.ToolTip1.SetToolTip(Me.DelayResultDataGrid, "List of delay results")
         '
