@@ -272,7 +272,7 @@ Partial Public Class Form1
             SaveSettings()
         End If
     End Sub
-    Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         Me.Close()
     End Sub
     ''' <summary>
