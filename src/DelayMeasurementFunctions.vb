@@ -965,7 +965,7 @@ Public Class DelayMeasurementFunctions
     Dim EndPass As Integer
     Dim MeasureBoxWasHidden As Boolean = True
     ' The correlation length is given in decimated samples. For example, 32768 / 2 = 16384.
-    Dim CrossCorrelator As New FastCorrelator(CorrLength / _SpeedFactor, _
+    Dim CrossCorrelator As New FastCorrelator(CInt(CorrLength / _SpeedFactor), _
                                               Convert.ToInt32(AnaLength * 48), Bidirectional)
 
     Try

@@ -25,6 +25,9 @@ Public Class Analyzer
     Private Shared ReadOnly Table() As String = { _
         "*CLS,,", "*RST,,", "*WAI,,", "*IDN,?,", "*OPT,?,", "*OPC,?,", _
         "SYSTem:ERRor,?,", "SYSTem:PROFile:CLIPboard,str,", "SYSTem:DISPlay:SCPiupdate,bool,0", _
+        "SYSTem:MONitor:STATe,bool,0", "SYSTem:MONitor:SOURce,enum:GENerator|ANLR,ANLR", _
+        "SYSTem:MONitor:SPEaker,bool,1", "SYSTem:MONitor:HEADphones,bool,0", "SYSTem:MONitor:AUXout,bool,0", _
+        "SYSTem:MONitor:GAIN,num:DB,-20", _
         "STATus:XQUEstionable:EVENt,?,", "STATus:XQUEstionable:PTRansition,num:,0", _
         "STATus:XQUEstionable:NTRansition,num:,0", _
         "INITiate,,", "INITiate:CONTinuous,enum:OFF|ON|RST,OFF", "ABORt,,", _
@@ -309,10 +312,10 @@ Public Class Analyzer
         If Text("SENS:FUNC") = "POLQA" Or Text("SENS:FUNC") = "PESQ" Then _Last.Store(LocalPath(Text("MMEM:STOR:PWAV")))
     End Sub
 
-    ''' <summary>Settings back to their *RST values; system settings are kept.</summary>
+    ''' <summary>Settings back to their *RST values; the clipboard profile is kept.</summary>
     Private Sub Reset()
         For Each Key As String In New List(Of String)(Settings.Keys)
-            If Not Key.StartsWith("SYST:") Then Settings.Remove(Key)
+            If Key <> "SYST:PROF:CLIP" Then Settings.Remove(Key)
         Next
         _Arb = New Single() {}
         _Last = Nothing
