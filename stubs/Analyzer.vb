@@ -368,13 +368,17 @@ Public Class Analyzer
     End Function
 
     ''' <summary>
-    ''' The built-in reference: 8.3085 s (398808 samples) of seeded noise in bursts of 0.6 s.
+    ''' The built-in reference: 8.3085 s (398808 samples) of seeded noise shaped like speech, a 50 ms
+    ''' accent at full scale, then syllables of 0.6 s at 0.13 of it. Its rms is about 0.053 of its
+    ''' peak (-25.4 dB), so at the default network level the mobile input speech calibration keeps
+    ''' the decoder output below full scale.
     ''' </summary>
     Private Shared Function Reference() As Single()
         Dim Samples(398807) As Single
         Dim Noise As New Random(1)
         For n As Integer = 0 To Samples.Length - 1
-            Samples(n) = CSng((Noise.NextDouble() - 0.5) * Math.Sin(Math.PI * n / 28800) ^ 2)
+            Dim Envelope As Double = If(n < 2400, Math.Sin(Math.PI * n / 2400) ^ 2, 0.13 * Math.Sin(Math.PI * n / 28800) ^ 2)
+            Samples(n) = CSng((Noise.NextDouble() - 0.5) * Envelope)
         Next
         Return Samples
     End Function
@@ -382,12 +386,12 @@ Public Class Analyzer
     ''' <summary>A white bitmap of HCOPy:GSIZe ("W x H") pixels on the clipboard.</summary>
     Private Sub Hardcopy()
         Dim Size() As String = Text("HCOP:GSIZ").ToLowerInvariant().Split("x"c)
-        Using Picture As New Bitmap(CInt(Val(Size(0))), CInt(Val(Size(1))))
-            Using Canvas As Graphics = Graphics.FromImage(Picture)
-                Canvas.Clear(Color.White)
-            End Using
-            Clipboard.SetImage(Picture)
+        ' The clipboard keeps the bitmap itself (Mono reads it later), so it is not disposed here.
+        Dim Picture As New Bitmap(CInt(Val(Size(0))), CInt(Val(Size(1))))
+        Using Canvas As Graphics = Graphics.FromImage(Picture)
+            Canvas.Clear(Color.White)
         End Using
+        Clipboard.SetImage(Picture)
     End Sub
 
 #End Region

@@ -5,7 +5,7 @@
 ''' <summary>
 ''' One sweep of the analyzer, computed from its settings with a plain model:
 ''' generator (sine or wav playback at SOURce:VOLTage on OUTPut:CHANnel, silent when OUTPut is off)
-''' -> one path per output/input pair (gain, ideal peak limiter, delay, noise) -> analyzer inputs
+''' -> one path per output/input pair (gain, peak limiter, delay, noise) -> analyzer inputs
 ''' (optional low-pass UFILter, readings in V or dBV, overload against the input range, the two
 ''' traces of TRACe:WAVeform, the speech-quality model of SpeechQuality).
 ''' </summary>
@@ -84,20 +84,21 @@ Public Class Measurement
                 Digital(n) = Generator(n, False)
             Next
         End If
-        Dim Peak As Double = 0
-        For Each x As Double In Digital
-            Peak = Math.Max(Peak, Math.Abs(Level * x))
-        Next
-
         For Input As Integer = 1 To 2
             Dim Link() As Double = Path(Output, Input)
-            Dim Gain As Double = Level * Link(0)
-            If Gain * Peak > 0 Then Gain *= Math.Min(1, Link(1) / (Link(0) * Peak))
-            Dim Noise As New Random(Input)
-            Inputs(Input) = New Double(Length - 1) {}
+            Dim x(Length - 1) As Double
             For n As Integer = 0 To Length - 1
-                Inputs(Input)(n) = Gain * Generator(n - CInt(Link(2)), Play) + NoiseFloor * Math.Sqrt(12) * (Noise.NextDouble() - 0.5)
+                x(n) = Level * Link(0) * Generator(n - CInt(Link(2)), Play)
             Next
+            ' The ideal peak limiter scales the whole recording down when its peak exceeds the
+            ' limit, so level readings saturate flat.
+            Dim Peak As Double = MaxAbs(x)
+            If Peak > Link(1) Then x = Array.ConvertAll(x, Function(v) v * Link(1) / Peak)
+            Dim Noise As New Random(Input)
+            For n As Integer = 0 To Length - 1
+                x(n) += NoiseFloor * Math.Sqrt(12) * (Noise.NextDouble() - 0.5)
+            Next
+            Inputs(Input) = x
         Next
 
         Dim A(Traced - 1) As Double
