@@ -220,7 +220,7 @@ Public Class Analyzer
             Case "MMEM:LOAD:STAT" : Return LoadState(Value)
             Case "MMEM:LOAD:ARB" : Return LoadArb(Value)
             Case "SENS:UFIL:FNAM" : Return Found(Value)
-            Case "MMEM:STOR:PWAV" : Last.Store(LocalPath(Value))
+            Case "MMEM:STOR:PWAV" : Last.Store(Value)
             Case "HCOP:IMM" : If Text("HCOP:DEST") = "CLIPBOARD" Then Hardcopy()
         End Select
         Return True
@@ -309,7 +309,7 @@ Public Class Analyzer
     Private Sub Sweep()
         _Last = New Measurement(Me)
         Event_ = Event_ Or (_Last.Overload And CInt(Num("STAT:XQUE:PTR")))
-        If Text("SENS:FUNC") = "POLQA" Or Text("SENS:FUNC") = "PESQ" Then _Last.Store(LocalPath(Text("MMEM:STOR:PWAV")))
+        If Text("SENS:FUNC") = "POLQA" Or Text("SENS:FUNC") = "PESQ" Then _Last.Store(Text("MMEM:STOR:PWAV"))
     End Sub
 
     ''' <summary>Settings back to their *RST values; the clipboard profile is kept.</summary>
@@ -325,19 +325,8 @@ Public Class Analyzer
 
 #Region " Files "
 
-    ''' <summary>
-    ''' Where an analyzer path lies here. Off Windows a drive-letter path loses its drive and goes
-    ''' under the home folder, as the program places its own drive roots: D:/UPV/User/x.wav is
-    ''' ~/UPV/User/x.wav.
-    ''' </summary>
-    Public Shared Function LocalPath(ByVal AnalyzerPath As String) As String
-        If Path.DirectorySeparatorChar = "\"c OrElse Not Regex.IsMatch(AnalyzerPath, "^[A-Za-z]:[\\/]") Then Return AnalyzerPath
-        Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), _
-                            AnalyzerPath.Substring(3).Replace("\"c, "/"c))
-    End Function
-
     Private Function Found(ByVal FileName As String) As Boolean
-        If File.Exists(LocalPath(FileName)) Then Return True
+        If File.Exists(FileName) Then Return True
         AddError(-256, "File name not found;" & FileName)
         Return False
     End Function
@@ -349,7 +338,7 @@ Public Class Analyzer
     Private Function LoadState(ByVal FileName As String) As Boolean
         If Not Found(FileName) Then Return False
         Reset()
-        For Each Line As String In File.ReadAllLines(LocalPath(FileName))
+        For Each Line As String In File.ReadAllLines(FileName)
             If Line.Trim() <> "" And Not Line.Trim().StartsWith("#") Then Execute(Line)
         Next
         Return True
@@ -361,7 +350,7 @@ Public Class Analyzer
         ElseIf Not Found(FileName) Then
             Return False
         Else
-            _Arb = WaveFile.Read(LocalPath(FileName))
+            _Arb = WaveFile.Read(FileName)
         End If
         _Last = Nothing
         Return True
