@@ -43,10 +43,10 @@ Public Class DialogTests
                                                     Return Dialog.ShowDialog()
                                                 End Using
                                             End Function,
-                                            UI.Fill(Of Signal)(Sub(D) D.BeginInvoke(New MethodInvoker(Sub()
-                                                                                                           D.BrowseButton.PerformClick()
-                                                                                                           D.OK_Button.PerformClick()
-                                                                                                       End Sub))),
+                                            UI.Fill(Of Signal)(Sub(D)
+                                                                   D.BrowseButton.PerformClick()
+                                                                   D.OK_Button.PerformClick()
+                                                               End Sub),
                                             UI.Choose(WavFile))
 
         Assert.Equal(DialogResult.OK, Result)

@@ -116,12 +116,17 @@ Public Module UI
                     If Unexpected Is Nothing Then Unexpected = Describe(F)
                     F.DialogResult = DialogResult.Cancel
                 Else
-                    Try
-                        Pending.Dequeue()(F)
-                    Catch ex As Exception
-                        If AnswerFailure Is Nothing Then AnswerFailure = ex
-                        F.DialogResult = DialogResult.Cancel
-                    End Try
+                    ' The answer runs after this tick returns, so a dialog that the answer opens
+                    ' is met by the next tick.
+                    Dim Answer As Action(Of Form) = Pending.Dequeue()
+                    F.BeginInvoke(New MethodInvoker(Sub()
+                                                        Try
+                                                            Answer(F)
+                                                        Catch ex As Exception
+                                                            If AnswerFailure Is Nothing Then AnswerFailure = ex
+                                                            F.DialogResult = DialogResult.Cancel
+                                                        End Try
+                                                    End Sub))
                 End If
                 Return
             End If
