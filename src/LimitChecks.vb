@@ -1,0 +1,112 @@
+Imports System.Globalization
+Imports System.IO
+
+''' <summary>
+''' What MOSLimitCheck and DelayLimitCheck share: reading a limit file, the verdict texts, the
+''' text export of a check table and the drawing of its report pages.
+''' </summary>
+Friend Module LimitChecks
+
+    ''' <summary>
+    ''' The directions a limit file must give a line for, spelled as the Direction column of the
+    ''' results spells them.
+    ''' </summary>
+    Friend ReadOnly Directions() As String = {"Uplink", "Downlink", "Network Loop", "Mobile Loop"}
+
+    ''' <summary>
+    ''' The limit file shipped in the Files folder beside the program, used while no other file
+    ''' has been chosen.
+    ''' </summary>
+    Friend Function DefaultLimitFile(ByVal Name As String) As String
+        Return Path.Combine(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Files"), Name)
+    End Function
+
+    ''' <summary>
+    ''' Reads a limit file: the header line, then one line per direction, e.g.
+    ''' "Uplink,3.0,1,2.5,1": the direction and FieldCount comma-separated numbers with "." as the
+    ''' decimal separator (a check flag is 1 or 0). Blank lines are skipped. Returns a table from
+    ''' each direction to its numbers, or Nothing when the file is missing, has another header, a
+    ''' line with another number of fields or a value that is not a number, or lacks a direction.
+    ''' </summary>
+    Friend Function ReadLimits(ByVal FileName As String, ByVal Header As String, ByVal FieldCount As Integer) As Hashtable
+        Dim Limits As New Hashtable
+        Dim Lines() As String
+        Dim Fields() As String
+        Dim Values() As Double
+        Dim I As Integer
+        Dim J As Integer
+
+        Try
+            Lines = File.ReadAllLines(FileName)
+            If Lines.Length = 0 OrElse Lines(0).Trim() <> Header Then Return Nothing
+            For I = 1 To Lines.Length - 1
+                If Lines(I).Trim() <> String.Empty Then
+                    Fields = Lines(I).Split(","c)
+                    If Fields.Length <> FieldCount + 1 Then Return Nothing
+                    ReDim Values(FieldCount - 1)
+                    For J = 0 To FieldCount - 1
+                        Values(J) = Double.Parse(Fields(J + 1).Trim(), CultureInfo.InvariantCulture)
+                    Next
+                    Limits(Fields(0).Trim()) = Values
+                End If
+            Next
+        Catch ex As Exception
+            Return Nothing
+        End Try
+        For Each Direction As String In Directions
+            If Not Limits.ContainsKey(Direction) Then Return Nothing
+        Next
+        Return Limits
+    End Function
+
+    ''' <summary>
+    ''' The verdict of one checked value.
+    ''' </summary>
+    Friend Function Verdict(ByVal Passed As Boolean) As String
+        If Passed Then Return "PASS"
+        Return "FAIL"
+    End Function
+
+    ''' <summary>
+    ''' Asks for a file in ExportDirectory and writes the title, the limit file and the table
+    ''' there as tab-separated text: a line of column names, then one line per row. On success
+    ''' ExportDirectory becomes the folder of the chosen file.
+    ''' </summary>
+    Friend Sub ExportTable(ByVal Dialog As SaveFileDialog, ByVal Title As String, ByVal LimitFile As String, _
+                           ByVal Table As DataTable, ByRef ExportDirectory As String)
+        Dim Writer As StreamWriter
+        Dim Values As New ArrayList
+
+        With Dialog
+            .Title = "Export " & Title
+            .FileName = Title.Replace(" ", String.Empty)
+            .Filter = "Tab Separated Text File (*.txt)|*.txt"
+            .InitialDirectory = ExportDirectory
+            If .ShowDialog() <> DialogResult.OK Then Return
+            Try
+                Writer = New StreamWriter(.FileName, False)
+                Try
+                    Writer.WriteLine(Title)
+                    Writer.WriteLine("Limit File" & vbTab & LimitFile)
+                    For Each Column As DataColumn In Table.Columns
+                        Values.Add(Column.ColumnName)
+                    Next
+                    Writer.WriteLine(String.Join(vbTab, CType(Values.ToArray(GetType(String)), String())))
+                    For Each Row As DataRow In Table.Rows
+                        Values.Clear()
+                        For Each Item As Object In Row.ItemArray
+                            Values.Add(Item.ToString())
+                        Next
+                        Writer.WriteLine(String.Join(vbTab, CType(Values.ToArray(GetType(String)), String())))
+                    Next
+                Finally
+                    Writer.Close()
+                End Try
+                ExportDirectory = Path.GetDirectoryName(.FileName)
+            Catch ex As Exception
+                MessageBox.Show("Error while writing the export file." & vbCrLf & ex.Message, Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End Try
+        End With
+    End Sub
+
+End Module
