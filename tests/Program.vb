@@ -1,0 +1,25 @@
+Imports SELDANOR.DRAROTIA.GA62_WithDelay
+
+''' <summary>
+''' Test helper: starts the program's main window as Main does, on the UI thread, and ends it.
+''' </summary>
+Public Module Program
+
+    ''' <summary>The program's working folder (~/UPV/1GA62 here).</summary>
+    Public ReadOnly WorkingDir As String = Form1.LocalRoot("D:\UPV\1GA62")
+
+    ''' <summary>Creates and shows Form1, answering the dialogs its start opens.</summary>
+    Public Function Start(ByVal ParamArray Answers() As Action(Of Form)) As Form1
+        Return UI.Run(Function()
+                          Dim Main As New Form1
+                          Main.Show()
+                          Return Main
+                      End Function, Answers)
+    End Function
+
+    ''' <summary>Ends the window without its close sequence, so nothing is saved.</summary>
+    Public Sub Discard(ByVal Main As Form1)
+        UI.Run(Sub() Main.Dispose())
+    End Sub
+
+End Module

@@ -1,0 +1,54 @@
+Imports SELDANOR.DRAROTIA.GA62_WithDelay
+
+''' <summary>
+''' Start and close: the working folder is installed, checked and updated from the shipped files,
+''' the analyzer is checked, and the state is saved on close and restored on the next start.
+''' </summary>
+Public Class StartAndCloseTests
+
+    Private Shared ReadOnly VersionFile As String = Path.Combine(WorkingDir, "Version.Inf")
+
+    <Fact>
+    Public Sub FirstStartInstallsTheWorkingFolderAndChecksTheAnalyzerWithoutWarning()
+        If Directory.Exists(WorkingDir) Then Directory.Delete(WorkingDir, True)
+        Dim Main As Form1 = Start()
+        Assert.True(File.Exists(Path.Combine(WorkingDir, "Delay_Uplink.set")))
+        Assert.Equal("1.3.5", File.ReadAllLines(VersionFile)(1))
+        Assert.True(Main.AutoGainRadioButton.Enabled)
+        Discard(Main)
+    End Sub
+
+    <Fact>
+    Public Sub AChangedShippedFileIsRestoredAndAnOlderVersionAsksToUpdate()
+        Discard(Start())
+        Dim Setup As String = Path.Combine(WorkingDir, "LoopCal.SET")
+        Dim Shipped As String = File.ReadAllText(Setup)
+        File.AppendAllText(Setup, "*RST" & vbCrLf)
+        Dim Main As Form1 = Start(UI.Press("Yes"))
+        Assert.Contains("Modified File", UI.Seen(0))
+        Discard(Main)
+        Assert.Equal(Shipped, File.ReadAllText(Setup))
+
+        File.WriteAllLines(VersionFile, {"UPV_1GA62_VER", "1.0.0"})
+        File.AppendAllText(Setup, "*RST" & vbCrLf)
+        Main = Start(UI.Press("Yes"))
+        Assert.Contains("Do you want to update", UI.Seen(0))
+        Discard(Main)
+        Assert.Equal(Shipped, File.ReadAllText(Setup))
+        Assert.Equal("1.3.5", File.ReadAllLines(VersionFile)(1))
+    End Sub
+
+    <Fact>
+    Public Sub CloseSavesTheStateThatTheNextStartShows()
+        Dim Main As Form1 = Start()
+        UI.Run(Sub()
+                   Main.RepetitionNumericUpDown.Value = 7
+                   Main.CloseButton.PerformClick()
+               End Sub)
+        Assert.True(File.Exists(Path.Combine(WorkingDir, "data.xml")))
+        Main = Start()
+        Assert.Equal(7D, Main.RepetitionNumericUpDown.Value)
+        Discard(Main)
+    End Sub
+
+End Class
