@@ -1,3 +1,5 @@
+Imports System.Drawing.Printing
+
 ''' <summary>
 ''' Checks the chosen DelayStatistics rows against the upper limits of a delay limit file and
 ''' shows the verdicts in TableCollection's DelayCheck table, which can be exported as text and
@@ -22,6 +24,14 @@ Public Class DelayLimitCheck
     ''' <summary>Indices into the DelayStatistics rows; Nothing or empty when nothing is to be checked.</summary>
     Public SelectedIndex() As Integer
     Public ExportDirectory As String
+
+    ''' <summary>The report draws these columns under these captions, and the Details columns with IncludeDetails.</summary>
+    Private ReportColumns() As String = {"Direction", "Signal", "Count", "Maximum", "MaximumUpperlimit", "MaximumVerdict", "Average", "AverageUpperLimit", "AverageVerdict", "Pct", "Percentile", "PercentileUpperLimit", "PercentileVerdict", "TotalVerdict"}
+    Private ReportCaptions() As String = {"Direction", "Signal", "Count", "Max. (ms)", "Limit", "Verdict", "Avg. (ms)", "Limit", "Verdict", "Pct. (%)", "Pct. (ms)", "Limit", "Verdict", "Total"}
+    Private ReportDetails() As String = {"Length", "SpeedFactor", "SubtractDelay", "StartTime", "EndTime"}
+    Private WithEvents Report As New UPVReport
+    ''' <summary>The next row of the report; -1 before its first page.</summary>
+    Private ReportRow As Integer
 
     Private Const Header As String = "UPV_1GA62_DELAYLIMITS"
 
@@ -76,8 +86,8 @@ Public Class DelayLimitCheck
         For Each Index As Integer In Indices
             Statistics = StatisticsTable.Rows(Index)
             Delays.Clear()
-            For Each Result As DataRow In XMLData.Tables("DelayResult").Rows
-                If Result("AverageIdentifier").ToString() = Statistics("AverageIdentifier").ToString() Then Delays.Add(CDbl(Result("Delay")))
+            For Each Result As DataRow In Statistics.GetChildRows("DelayStatisticsDelayResult")
+                Delays.Add(CDbl(Result("Delay")))
             Next
             Delays.Sort()
             Limit = Limits(Statistics("Direction").ToString())
@@ -147,6 +157,28 @@ Public Class DelayLimitCheck
 
     Private Sub ExportButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportButton.Click
         LimitChecks.ExportTable(SaveFileDialog1, Text, LimitFileTextBox.Text, XMLData.Tables("DelayCheck"), ExportDirectory)
+    End Sub
+
+    Private Sub ReportButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReportButton.Click
+        Report.Landscape = True
+        Report.HasFooter = True
+        If Preview Then
+            Report.PrintPreview()
+        Else
+            Report.PrintDialog()
+        End If
+    End Sub
+
+    Private Sub Report_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles Report.BeginPrint
+        ReportRow = -1
+    End Sub
+
+    Private Sub Report_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles Report.PrintPage
+        Dim Details() As String = Nothing
+        If IncludeDetails Then Details = ReportDetails
+        e.HasMorePages = LimitChecks.DrawPage(e.Graphics, e.MarginBounds, Text, _
+            LimitChecks.Heading(LimitFileTextBox.Text, IncludeOperator, OperatorName, IncludeDUT, TestObject, IncludeComment, CommentText), _
+            XMLData.Tables("DelayCheck"), ReportColumns, ReportCaptions, Details, ReportRow)
     End Sub
 
 End Class

@@ -109,4 +109,87 @@ Friend Module LimitChecks
         End With
     End Sub
 
+    ''' <summary>
+    ''' The lines that head a report: the limit file, then the operator, the device under test and
+    ''' the comment as the Include flags say.
+    ''' </summary>
+    Friend Function Heading(ByVal LimitFile As String, ByVal IncludeOperator As Boolean, ByVal OperatorName As String, _
+                            ByVal IncludeDUT As Boolean, ByVal TestObject As Form1.ObjectDescription, _
+                            ByVal IncludeComment As Boolean, ByVal CommentText As String) As ArrayList
+        Dim Lines As New ArrayList
+        Lines.Add("Limit File: " & LimitFile)
+        If IncludeOperator Then Lines.Add("Operator: " & OperatorName)
+        If IncludeDUT Then
+            Lines.Add("Device: " & TestObject.Name & "    Type: " & TestObject.Type & _
+                      "    Manufacturer: " & TestObject.Manufacturer & "    Serial: " & TestObject.Serial)
+        End If
+        If IncludeComment Then Lines.Add("Comment: " & CommentText)
+        Return Lines
+    End Function
+
+    ''' <summary>
+    ''' Draws one report page into Bounds and returns whether rows remain for another page. Row is
+    ''' -1 on the first page, which starts with the title and the Heading lines; then it is the
+    ''' next table row to draw. Each row takes a line of the Columns under their Captions and,
+    ''' when Details is given, a second line of "caption: value" pairs of the Details columns.
+    ''' </summary>
+    Friend Function DrawPage(ByVal Graphics As Graphics, ByVal Bounds As Rectangle, ByVal Title As String, ByVal Heading As ArrayList, _
+                             ByVal Table As DataTable, ByVal Columns() As String, ByVal Captions() As String, _
+                             ByVal Details() As String, ByRef Row As Integer) As Boolean
+        Dim TextFont As New Font("Arial", 8)
+        Dim BoldFont As New Font("Arial", 8, FontStyle.Bold)
+        Dim LineHeight As Single = TextFont.GetHeight(Graphics)
+        Dim Width As Single = Bounds.Width / Columns.Length
+        Dim Y As Single = Bounds.Top
+        ' A cell too narrow for its text ends in "..." instead of wrapping into the next line.
+        Dim Cell As New StringFormat(StringFormatFlags.NoWrap)
+        Cell.Trimming = StringTrimming.EllipsisCharacter
+        Dim I As Integer
+        Dim Text As String
+
+        If Row < 0 Then
+            Dim TitleFont As New Font("Arial", 14, FontStyle.Bold)
+            Graphics.DrawString(Title, TitleFont, Brushes.Black, Bounds.Left, Y)
+            Y += TitleFont.GetHeight(Graphics) + LineHeight
+            For Each Line As String In Heading
+                Dim Size As SizeF = Graphics.MeasureString(Line, TextFont, Bounds.Width)
+                Graphics.DrawString(Line, TextFont, Brushes.Black, New RectangleF(Bounds.Left, Y, Bounds.Width, Size.Height))
+                Y += Size.Height
+            Next
+            Y += LineHeight
+            Row = 0
+        End If
+
+        For I = 0 To Columns.Length - 1
+            Graphics.DrawString(Captions(I), BoldFont, Brushes.Black, New RectangleF(Bounds.Left + I * Width, Y, Width, LineHeight), Cell)
+        Next
+        Y += LineHeight
+        Graphics.DrawLine(Pens.Black, Bounds.Left, Y, Bounds.Right, Y)
+
+        While Row < Table.Rows.Count
+            If Y + LineHeight * (If(Details Is Nothing, 1, 2) + 0.5) > Bounds.Bottom Then Return True
+            Y += LineHeight * 0.5
+            For I = 0 To Columns.Length - 1
+                Graphics.DrawString(CellText(Table.Rows(Row)(Columns(I))), TextFont, Brushes.Black, New RectangleF(Bounds.Left + I * Width, Y, Width, LineHeight), Cell)
+            Next
+            Y += LineHeight
+            If Not Details Is Nothing Then
+                Text = String.Empty
+                For Each Name As String In Details
+                    Text &= Name & ": " & CellText(Table.Rows(Row)(Name)) & "    "
+                Next
+                Graphics.DrawString(Text, TextFont, Brushes.Black, New RectangleF(Bounds.Left + Width, Y, Bounds.Width - Width, LineHeight))
+                Y += LineHeight
+            End If
+            Row += 1
+        End While
+        Return False
+    End Function
+
+    ''' <summary>Numbers with at most three decimals (e.g. 123.4567 as "123.457"), the rest as text.</summary>
+    Private Function CellText(ByVal Value As Object) As String
+        If TypeOf Value Is Double Then Return CDbl(Value).ToString("0.###")
+        Return Value.ToString()
+    End Function
+
 End Module

@@ -1,3 +1,5 @@
+Imports System.Drawing.Printing
+
 ''' <summary>
 ''' Checks the chosen Statistics rows against the lower limits of a MOS limit file and shows the
 ''' verdicts in a table of its own, which can be exported as text and printed as a report. The
@@ -21,6 +23,14 @@ Public Class MOSLimitCheck
     ''' <summary>Indices into the Statistics rows; Nothing or empty when nothing is to be checked.</summary>
     Public SelectedIndex() As Integer
     Public ExportDirectory As String
+
+    ''' <summary>The report draws these columns under these captions, and the Details columns with IncludeDetails.</summary>
+    Private ReportColumns() As String = {"Direction", "Measurement", "Band", "Signal", "MOSAverage", "AverageLowerLimit", "AverageVerdict", "MOSMin", "MinimumLowerLimit", "MinimumVerdict", "TotalVerdict"}
+    Private ReportCaptions() As String = {"Direction", "Measurement", "Band", "Signal", "Avg. MOS", "Limit", "Verdict", "Min. MOS", "Limit", "Verdict", "Total"}
+    Private ReportDetails() As String = {"Length", "AverageIdentifier"}
+    Private WithEvents Report As New UPVReport
+    ''' <summary>The next row of the report; -1 before its first page.</summary>
+    Private ReportRow As Integer
 
     Private Const Header As String = "UPV_1GA62_MOSLIMITS"
     Private CheckTable As New DataTable("MOSCheck")
@@ -127,6 +137,28 @@ Public Class MOSLimitCheck
 
     Private Sub ExportButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportButton.Click
         LimitChecks.ExportTable(SaveFileDialog1, Text, LimitFileTextBox.Text, CheckTable, ExportDirectory)
+    End Sub
+
+    Private Sub ReportButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReportButton.Click
+        Report.Landscape = True
+        Report.HasFooter = True
+        If Preview Then
+            Report.PrintPreview()
+        Else
+            Report.PrintDialog()
+        End If
+    End Sub
+
+    Private Sub Report_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles Report.BeginPrint
+        ReportRow = -1
+    End Sub
+
+    Private Sub Report_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles Report.PrintPage
+        Dim Details() As String = Nothing
+        If IncludeDetails Then Details = ReportDetails
+        e.HasMorePages = LimitChecks.DrawPage(e.Graphics, e.MarginBounds, Text, _
+            LimitChecks.Heading(LimitFileTextBox.Text, IncludeOperator, OperatorName, IncludeDUT, TestObject, IncludeComment, CommentText), _
+            CheckTable, ReportColumns, ReportCaptions, Details, ReportRow)
     End Sub
 
 End Class
