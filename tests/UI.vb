@@ -104,6 +104,8 @@ Public Module UI
     End Sub
 
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        ' A dialog object shown again (file dialogs are reused) is a new dialog to answer.
+        Handled.RemoveWhere(Function(F As Form) Not F.Visible)
         Dim Open As New List(Of Form)
         For Each F As Form In Application.OpenForms
             Open.Add(F)
