@@ -38,16 +38,31 @@ Public Class StartAndCloseTests
         Assert.Equal("1.3.5", File.ReadAllLines(VersionFile)(1))
     End Sub
 
+    Private Shared Function ClipboardProfile(Optional ByVal NewProfile As String = Nothing) As String
+        Return UI.Run(Function()
+                          UPVRemote.InitiateUpx("localhost")
+                          If NewProfile IsNot Nothing Then UPVRemote.UPVCommand2("SYSTem:PROFile:CLIPboard '" & NewProfile & "'")
+                          Dim Profile As String = UPVRemote.UPVQuery2("SYSTem:PROFile:CLIPboard?")
+                          UPVRemote.CloseUpx()
+                          Return Profile
+                      End Function)
+    End Function
+
     <Fact>
-    Public Sub CloseSavesTheStateThatTheNextStartShows()
+    Public Sub CloseRestoresTheClipboardProfileAndSavesTheStateThatTheNextStartShows()
         Dim Main As Form1 = Start()
+        Dim Profile As String = ClipboardProfile()
+        Assert.NotEqual(Profile, ClipboardProfile(Path.Combine(WorkingDir, "SmallHardcopy.gpf")))
         UI.Run(Sub()
                    Main.RepetitionNumericUpDown.Value = 7
+                   CType(Main.SignalDataGrid.DataSource, DataView).Table.Rows.Add(1, True, "speech", 2.5, -6.0, DBNull.Value, WorkingDir)
                    Main.CloseButton.PerformClick()
                End Sub)
+        Assert.Equal(Profile, ClipboardProfile())
         Assert.True(File.Exists(Path.Combine(WorkingDir, "data.xml")))
         Main = Start()
         Assert.Equal(7D, Main.RepetitionNumericUpDown.Value)
+        Assert.Equal("speech", CType(Main.SignalDataGrid.DataSource, DataView)(0)("Name"))
         Discard(Main)
     End Sub
 
