@@ -64,6 +64,7 @@ Public Class StartAndCloseTests
         Assert.Equal(7D, Main.RepetitionNumericUpDown.Value)
         Assert.Equal("speech", CType(Main.SignalDataGrid.DataSource, DataView)(0)("Name"))
         Discard(Main)
+        File.Delete(Path.Combine(WorkingDir, "data.xml"))
     End Sub
 
 End Class
