@@ -1286,7 +1286,8 @@ Public Class DelayMeasurementFunctions
 
       Maximum = CInt(Math.Round((BrokenXArray.Length / 300) - 0.5))
 
-      ReDim YValues(CInt(PointCount / Maximum) - 1)
+      ' Whole bins only: a rounded-up count would read past the end of n in the last bin.
+      ReDim YValues(PointCount \ Maximum - 1)
       ReDim XValues(YValues.Length - 1)
 
       For i = 0 To YValues.Length - 1

@@ -384,7 +384,121 @@ Partial Public Class Form1
 
     End Sub 'ExportDelayResults
 
+    ''' <summary>
+    ''' Same layout as ExportDelayResults, but only delay statistics rows whose Select column is
+    ''' True are written, and results are taken as children of those rows.
+    ''' </summary>
     Private Sub ExportSelectedDelayResults()
+
+        Try
+
+            'Get file name from user
+            With SaveFileDialog1
+                .Title = "Results File"
+                .FileName = "Curve"
+                .Filter = "Tab Separated Text File (*.txt)|*.txt|Comma Separated File (*.csv)|*.csv"
+                .InitialDirectory = ExportDir
+
+                If .ShowDialog = Windows.Forms.DialogResult.OK Then
+                    Dim resultLine As TableCollection.DelayResultRow
+                    Dim dividerChar As Char
+                    Dim inString As String
+                    Dim iLoop As Integer
+                    Dim jLoop As Integer
+
+                    'Open file
+                    FileOpen(1, .FileName, OpenMode.Output)
+
+                    If .FilterIndex = 1 Then
+                        dividerChar = Convert.ToChar(vbTab)
+                    Else
+                        dividerChar = ","c
+                    End If
+
+                    'Output Delay Statistics
+                    PrintLine(1, "Delay Statistics")
+                    inString = "No." & dividerChar & _
+                               "Direction" & dividerChar & _
+                               "Signal" & dividerChar & _
+                               "Length" & dividerChar & _
+                               "Speed Factor" & dividerChar & _
+                               "Subtract" & dividerChar & _
+                               "Start Time" & dividerChar & _
+                               "End Time" & dividerChar & _
+                               "Avg. delay" & dividerChar & _
+                               "Max. delay" & dividerChar & _
+                               "Min. delay" & dividerChar & _
+                               "Max. S/N Factor" & dividerChar & _
+                               "Min. S/N Factor" & dividerChar & _
+                               "Identifier"
+
+                    PrintLine(1, inString)
+
+                    For iLoop = 0 To DelayStatisticsList.Rows.Count - 1
+                        ' Unselected rows are skipped here and again in the result block, so both
+                        ' blocks cover the same selection.
+                        If DelayStatisticsList.Rows(iLoop).Item("Select") = True Then
+                            inString = DelayStatisticsList.Rows(iLoop).Item(0).ToString
+                            For jLoop = 2 To DelayStatisticsList.Columns.Count - 1
+                                inString = inString & dividerChar & _
+                                           DelayStatisticsList.Rows(iLoop).Item(jLoop).ToString
+                            Next
+
+                            PrintLine(1, inString)
+                        End If
+                    Next
+
+                    'Output Delay Results
+                    PrintLine(1, "Delay Result")
+                    inString = "No." & dividerChar & _
+                               "Direction" & dividerChar & _
+                               "Signal" & dividerChar & _
+                               "Length" & dividerChar & _
+                               "Speed Factor" & dividerChar & _
+                               "Subtract" & dividerChar & _
+                               "Time" & dividerChar & _
+                               "Delay" & dividerChar & _
+                               "S/N Factor" & dividerChar & _
+                               "Curve File" & dividerChar & _
+                               "Identifier" & dividerChar & _
+                               "Elapsed Time"
+
+                    PrintLine(1, inString)
+
+                    For iLoop = 0 To DelayStatisticsList.Rows.Count - 1
+                        If DelayStatisticsList.Rows(iLoop).Item("Select") = True Then
+                            ' Results come through the relation on AverageIdentifier, grouped by
+                            ' statistics row in DelayStatisticsList order.
+                            For Each resultLine In DelayStatisticsList.Rows(iLoop).GetChildRows("DelayStatisticsDelayResult")
+                                inString = resultLine.Item(0).ToString
+                                For jLoop = 1 To DelayResultsList.Columns.Count - 1
+                                    inString = inString & dividerChar & _
+                                               resultLine.Item(jLoop).ToString
+                                Next
+
+                                PrintLine(1, inString)
+                            Next
+                        End If
+                    Next
+
+                    'Close file
+                    FileClose(1)
+
+                    'Get directory name
+                    ExportDir = .FileName.Remove(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar), .FileName.Length - .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
+                End If
+            End With
+
+        Catch ex As Exception
+
+            'Close file
+            FileClose()
+
+            'Show error message
+            MessageBox.Show("Error during results export.", Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+        End Try
+
     End Sub 'ExportSelectedDelayResults
 #End Region 'Subs
 

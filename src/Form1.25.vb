@@ -334,7 +334,139 @@ Partial Public Class Form1
         CheckAllDelayResults()
     End Sub
 
+    ''' <summary>
+    ''' Measures each ticked path in turn (uplink, downlink, network loop, mobile loop): its delay
+    ''' setup is loaded, the repetitions run with the tab's values, and the series gets its
+    ''' statistics row on the Delay Results tab. The loaders leave the session open, so it is closed
+    ''' after each path. An abort or an analyzer error ends the run; a path whose setup does not
+    ''' load is skipped.
+    ''' </summary>
     Private Sub RunDelayMeasurements()
+        Dim PathCheckBox As CheckBox() = {DelayUplinkCheckBox, DelayDownlinkCheckBox, DelayNetloopCheckBox, DelayMobileloopCheckBox}
+        Dim Direction As String() = {"Uplink", "Downlink", "Network Loop", "Mobile Loop"}
+        Dim Subtract As NumericUpDown() = {ULSubtractUpDown, DLSubtractUpDown, NLSubtractUpDown, MLSubtractUpDown}
+        Dim CurveDirectory As String = String.Empty
+        Dim Identifier As String
+        Dim NewRows As DataRow()
+        Dim Break As Boolean = False
+        Dim Loaded As Boolean
+        Dim Success As Boolean
+
+        If StoreCurvesCheckBox.Checked Then CurveDirectory = CurvesFolderTextBox.Text
+        DelayMeasurement.ShowCurve = ShowCurvesCheckBox.Checked
+
+        For i As Integer = 0 To 3
+            If PathCheckBox(i).Checked Then
+                Select Case i
+                    Case 0
+                        Loaded = LoadUplinkDelaySetup()
+                    Case 1
+                        Loaded = LoadDownlinkDelaySetup()
+                    Case 2
+                        Loaded = LoadNetworkLoopDelaySetup()
+                    Case 3
+                        Loaded = LoadMobileLoopDelaySetup()
+                End Select
+                Success = False
+                NewRows = Nothing
+                If Loaded Then
+                    ' The identifier links the series' result rows with its statistics row. It
+                    ' sorts in the order the series are added, as ClearMarkedDelayResult expects.
+                    Identifier = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss.fff")
+                    Success = DelayMeasurement.LengthRunMultiple(Direction(i), SpecialSpeedFactor(DelaySignalComboBox.SelectedIndex), _
+                                                                 CInt(LengthUpDown.Value), MinSN, CDbl(IgnoreNumericUpDown.Value), _
+                                                                 CDbl(Subtract(i).Value), CInt(DelayRepetitionUpDown.Value), _
+                                                                 CurveDirectory, WorkingDir, Identifier, DelayResultsList, NewRows, Break)
+                    If Success Then
+                        DelayMeasurement.Statistics(Direction(i), CInt(DelayIgnoreHighestUpDown.Value), CInt(DelayIgnoreLowestUpDown.Value), _
+                                                    Identifier, DelayResultsList, DelayStatisticsList, NewRows)
+                    End If
+                    CalculateElapsedTime(NewRows)
+                End If
+                UPVRemote.CloseUpx()
+                If UPVRemote.UPVError Then
+                    ' A loader that met the error has shown it already.
+                    If Loaded Then MessageBox.Show(UPVRemote.UPVErrorString, "UPV Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit For
+                End If
+                If Loaded And Not Success And DelayMeasurement.ErrorMessage = "Aborted" Then Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' One delay measurement of the path whose setup the loader has just loaded (Loaded is its
+    ''' result). The delay and its S/N go into the Results box, and the curve too when Show Curves
+    ''' is ticked. The loaders leave the session open, so it is closed here.
+    ''' </summary>
+    Private Sub MeasureSingleDelay(ByVal Loaded As Boolean)
+        Dim XValues() As Double
+        Dim YValues() As Double
+        Dim Delay As Double
+        Dim SN As Double
+
+        ClearDelayResults()
+        CrossCorrPictureBox.Image = Nothing
+        If Loaded Then
+            ' Correlation and analysis lengths of the chosen signal, as LengthRunMultiple takes
+            ' them for CSS 32k (index 0) and for the 64k signals.
+            Dim CorrLength As Integer = IIf(DelaySignalComboBox.SelectedIndex = 0, &H8000, &H10000)
+            Dim AnaLength As Integer = IIf(DelaySignalComboBox.SelectedIndex = 0, 725, 1450)
+            DelayMeasurement.SpeedFactor = SpecialSpeedFactor(DelaySignalComboBox.SelectedIndex)
+            ' A low S/N returns True with the delay left at the "no delay" mark (Single.MaxValue).
+            If DelayMeasurement.LengthDelayMeasurement(CDbl(IgnoreNumericUpDown.Value), CorrLength, AnaLength, CInt(LengthUpDown.Value), _
+                                                       MinSN, False, XValues, YValues, Delay, SN) And Delay < 3.0E+38 Then
+                DelayResultTextBox.Text = Delay.ToString("0.000")
+                SNTextBox.Text = SN.ToString("0.000")
+                If ShowCurvesCheckBox.Checked Then
+                    DelayMeasurement.SetScreenshot(WorkingDir, CrossCorrPictureBox.Width, CrossCorrPictureBox.Height)
+                    CrossCorrPictureBox.Image = DelayMeasurement.CurveDiagram(XValues, YValues)
+                End If
+            ElseIf DelayMeasurement.ErrorMessage <> "Aborted" Then
+                MessageBox.Show("No delay measured." & vbCrLf & DelayMeasurement.ErrorMessage, "Delay Measurement", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        End If
+        UPVRemote.CloseUpx()
+        If Loaded And UPVRemote.UPVError Then
+            MessageBox.Show(UPVRemote.UPVErrorString, "UPV Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+    End Sub
+
+    Private Sub UplinkDelayButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UplinkDelayButton.Click
+        MeasureSingleDelay(LoadUplinkDelaySetup())
+    End Sub
+
+    Private Sub DownlinkDelayButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownlinkDelayButton.Click
+        MeasureSingleDelay(LoadDownlinkDelaySetup())
+    End Sub
+
+    Private Sub NetLoopDelayButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NetLoopDelayButton.Click
+        MeasureSingleDelay(LoadNetworkLoopDelaySetup())
+    End Sub
+
+    Private Sub MobileLoopDelayButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MobileLoopDelayButton.Click
+        MeasureSingleDelay(LoadMobileLoopDelaySetup())
+    End Sub
+
+    ''' <summary>
+    ''' The spin box shows the factor of the chosen delay signal, so choosing another signal shows
+    ''' that signal's factor.
+    ''' </summary>
+    Private Sub DelaySignalComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DelaySignalComboBox.SelectedIndexChanged
+        If DelaySignalComboBox.SelectedIndex > -1 Then SpeedFactorUpDown.Value = SpecialSpeedFactor(DelaySignalComboBox.SelectedIndex)
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the factor for the chosen delay signal and shows the resolution it gives: one
+    ''' decimated lag is SpeedFactor samples at 48 samples per ms.
+    ''' </summary>
+    Private Sub SpeedFactorUpDown_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpeedFactorUpDown.ValueChanged
+        If DelaySignalComboBox.SelectedIndex > -1 Then SpecialSpeedFactor(DelaySignalComboBox.SelectedIndex) = SpeedFactorUpDown.Value
+        ResolutionTextBox.Text = (SpeedFactorUpDown.Value / 48).ToString("0.000 ms")
+    End Sub
+
+    Private Sub PreconditionSignalBrowseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreconditionSignalBrowseButton.Click
+        PreconditionFileBrowse()
     End Sub
 
 #End Region

@@ -372,7 +372,10 @@ Public Class Analyzer
         Return Samples
     End Function
 
-    ''' <summary>A white bitmap of HCOPy:GSIZe ("W x H") pixels on the clipboard.</summary>
+    ''' <summary>
+    ''' A white bitmap of HCOPy:GSIZe ("W x H") pixels on the clipboard, also as an "image/bmp"
+    ''' stream: Mono's clipboard carries no bitmaps, but it carries that stream.
+    ''' </summary>
     Private Sub Hardcopy()
         Dim Size() As String = Text("HCOP:GSIZ").ToLowerInvariant().Split("x"c)
         ' The clipboard keeps the bitmap itself (Mono reads it later), so it is not disposed here.
@@ -380,7 +383,12 @@ Public Class Analyzer
         Using Canvas As Graphics = Graphics.FromImage(Picture)
             Canvas.Clear(Color.White)
         End Using
-        Clipboard.SetImage(Picture)
+        Dim Stream As New IO.MemoryStream()
+        Picture.Save(Stream, Imaging.ImageFormat.Bmp)
+        Stream.Position = 0
+        Dim Data As New DataObject(DataFormats.Bitmap, Picture)
+        Data.SetData("image/bmp", Stream)
+        Clipboard.SetDataObject(Data, True)
     End Sub
 
 #End Region
