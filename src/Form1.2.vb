@@ -102,6 +102,11 @@ Partial Public Class Form1
 
 	Dim HasB2 As Boolean = False
 	Dim AnalysisSetupFile As String = "SpeechAnalysis_AD.set"
+	''' <summary>
+	''' The degraded signal playing now. The next one stops it, as on Windows, where a program plays
+	''' one sound at a time.
+	''' </summary>
+	Dim DegradedPlayer As Media.SoundPlayer
 #End Region
 
 
@@ -114,6 +119,14 @@ Partial Public Class Form1
 
 		'This call is required by the Windows Form Designer.
 		InitializeComponent()
+
+		' Mono's DataGrid fails to open the result rows of a statistics row that have a table style
+		' of their own (it lays the style out before it has rows), so there they show in the
+		' default columns.
+		If Type.GetType("Mono.Runtime") IsNot Nothing Then
+			ResultsDataGrid.TableStyles.Remove(DataGridTableStyle5)
+			DelayResultDataGrid.TableStyles.Remove(DataGridTableStyle1)
+		End If
 
 	End Sub
 

@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.Drawing.Printing
 Imports System.Windows.Forms.DialogResult
 Imports System.Math
+Imports System.Media
 Imports SELDANOR.UnitTest
 Imports UpvFramework
 
@@ -491,4 +492,255 @@ Partial Public Class Form1
             RPT.PrintDialog()
         End If
     End Sub
+
+#Region " Report pages "
+
+    ''' <summary>
+    ''' Every run of a report (a preview, and a print started from it) starts again at the header:
+    ''' CurrentRowIndex -1 stands for the header, then it is the statistics row being printed.
+    ''' </summary>
+    Private Sub RPT_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles RPT.BeginPrint
+        CurrentRowIndex = -1
+        DetailsPending = False
+        DetailsCount = 0
+        RowCount = 0
+    End Sub
+
+    ''' <summary>
+    ''' Draws one page: the title; on the first page the operator, the DUT and the comment when their
+    ''' boxes are ticked; then the statistics rows that ChosenMode covers, each followed by its result
+    ''' rows when Details is set, in the grid's columns. A statistics row starts on a page only with
+    ''' room for itself and its first result row; result rows left over continue on the next page
+    ''' under their statistics row, repeated.
+    ''' </summary>
+    Private Sub RPT_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles RPT.PrintPage
+        Dim Quality As Boolean = (ReportDataSource = SourceMode.Quality)
+        Dim Grid As DataGrid = IIf(Quality, ResultsDataGrid, DelayResultDataGrid)
+        Dim Statistics As DataTable = IIf(Quality, StatisticsList, DelayStatisticsList)
+        Dim Relation As DataRelation = XMLData.Relations(IIf(Quality, "StatisticsResult", "DelayStatisticsDelayResult"))
+        ' The designer's styles: under Mono the grids keep only the statistics styles (Sub New).
+        Dim Style As DataGridTableStyle = IIf(Quality, DataGridTableStyle2, DataGridTableStyle4)
+        Dim DetailStyle As DataGridTableStyle = IIf(Quality, DataGridTableStyle5, DataGridTableStyle1)
+        Dim Left As Single = e.MarginBounds.Left
+        Dim DetailLeft As Single = Left + 20
+        Dim Info As String = String.Empty
+        Dim InfoSize As SizeF
+        Dim Row As DataRow
+        Dim Children() As DataRow
+        Dim Needed As Single
+
+        Using TitleFont As New Font("Arial", 12, FontStyle.Bold), TextFont As New Font("Arial", 8), HeadFont As New Font("Arial", 6, FontStyle.Bold), DetailFont As New Font("Arial", 6)
+            CurrentPosition = e.MarginBounds.Top
+            e.Graphics.DrawString(IIf(Quality, "PESQ and POLQA Results", "Delay Results"), TitleFont, Brushes.Black, Left, CurrentPosition)
+            CurrentPosition += TitleFont.GetHeight(e.Graphics) + 10
+            If CurrentRowIndex = -1 Then
+                If IIf(Quality, IncludeOperatorCheckBox, DelayOperatorCheckBox).Checked Then Info &= "Operator: " & OperatorName & vbCrLf
+                If IIf(Quality, IncludeDUTCheckBox, DelayDUTCheckBox).Checked Then
+                    Info &= "Device Under Test: " & TestObject.Name & vbCrLf & "Type: " & TestObject.Type & vbCrLf & _
+                            "Manufacturer: " & TestObject.Manufacturer & vbCrLf & "Serial No.: " & TestObject.Serial & vbCrLf
+                End If
+                If IIf(Quality, IncludeCommentCheckBox, DelayCommentCheckBox).Checked Then Info &= "Comment: " & CommentText & vbCrLf
+                InfoSize = e.Graphics.MeasureString(Info, TextFont, e.MarginBounds.Width)
+                e.Graphics.DrawString(Info, TextFont, Brushes.Black, New RectangleF(Left, CurrentPosition, e.MarginBounds.Width, InfoSize.Height))
+                CurrentPosition += InfoSize.Height + 10
+                CurrentRowIndex = 0
+            End If
+            ReportLine(e, Style, Nothing, HeadFont, Left, True)
+            Do While CurrentRowIndex < Statistics.Rows.Count
+                Row = Statistics.Rows(CurrentRowIndex)
+                Children = Row.GetChildRows(Relation)
+                If DetailsPending Then
+                    ReportLine(e, Style, Row, TextFont, Left, True)
+                    ReportLine(e, DetailStyle, Nothing, HeadFont, DetailLeft, True)
+                ElseIf (ChosenMode = ReportMode.All) Or (ChosenMode = ReportMode.Selected And Row("Select").Equals(True)) Or _
+                       (ChosenMode = ReportMode.Marked And CurrentRowIndex = Grid.CurrentRowIndex) Then
+                    DetailsPending = Details And Children.Length > 0
+                    Needed = ReportLine(e, Style, Row, TextFont, Left, False)
+                    If DetailsPending Then Needed += ReportLine(e, DetailStyle, Nothing, HeadFont, DetailLeft, False) + ReportLine(e, DetailStyle, Children(0), DetailFont, DetailLeft, False)
+                    If CurrentPosition + Needed > e.MarginBounds.Bottom Then
+                        DetailsPending = False
+                        e.HasMorePages = True
+                        Exit Sub
+                    End If
+                    ReportLine(e, Style, Row, TextFont, Left, True)
+                    RowCount += 1
+                    DetailsCount = 0
+                    If DetailsPending Then ReportLine(e, DetailStyle, Nothing, HeadFont, DetailLeft, True)
+                End If
+                Do While DetailsPending
+                    If CurrentPosition + ReportLine(e, DetailStyle, Children(DetailsCount), DetailFont, DetailLeft, False) > e.MarginBounds.Bottom Then
+                        e.HasMorePages = True
+                        Exit Sub
+                    End If
+                    ReportLine(e, DetailStyle, Children(DetailsCount), DetailFont, DetailLeft, True)
+                    DetailsCount += 1
+                    DetailsPending = DetailsCount < Children.Length
+                Loop
+                CurrentRowIndex += 1
+            Loop
+            If RowCount = 0 Then e.Graphics.DrawString("No results to report.", TextFont, Brushes.Black, Left, CurrentPosition)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Measures one line of a report in the columns of Style (the grid's, without Select), spread
+    ''' by the grid's widths from Left to the right margin: the column headers, wrapped, when Row is
+    ''' Nothing, otherwise Row's values formatted as the grid shows them. With Draw it draws the line
+    ''' at CurrentPosition and moves CurrentPosition below it. Returns the line's height.
+    ''' </summary>
+    Private Function ReportLine(ByVal e As PrintPageEventArgs, ByVal Style As DataGridTableStyle, ByVal Row As DataRow, ByVal Font As Font, ByVal Left As Single, ByVal Draw As Boolean) As Single
+        Dim Column As DataGridColumnStyle
+        Dim Total As Integer = 0
+        Dim Scale As Single
+        Dim Text As String
+        Dim Height As Single = Font.GetHeight(e.Graphics) + 2
+        Dim Format As New StringFormat(StringFormatFlags.NoWrap)
+
+        For Each Column In Style.GridColumnStyles
+            If Column.MappingName <> "Select" Then Total += Column.Width
+        Next
+        Scale = (e.MarginBounds.Right - Left) / Total
+        ' Headers may wrap; values stay on one line, a long one (a file path) cut with an ellipsis.
+        If Row Is Nothing Then Format = New StringFormat
+        Format.Trimming = StringTrimming.EllipsisPath
+        For Each Column In Style.GridColumnStyles
+            If Column.MappingName <> "Select" Then
+                If Row Is Nothing Then
+                    Text = Column.HeaderText
+                    Height = Max(Height, e.Graphics.MeasureString(Text, Font, CInt(Column.Width * Scale - 2)).Height + 2)
+                ElseIf IsDBNull(Row(Column.MappingName)) Then
+                    Text = String.Empty
+                ElseIf TypeOf Row(Column.MappingName) Is Boolean Then
+                    Text = IIf(Row(Column.MappingName), "x", String.Empty)
+                ElseIf TypeOf Column Is DataGridTextBoxColumn AndAlso CType(Column, DataGridTextBoxColumn).Format <> String.Empty Then
+                    Text = CType(Row(Column.MappingName), IFormattable).ToString(CType(Column, DataGridTextBoxColumn).Format, Nothing)
+                Else
+                    Text = Row(Column.MappingName).ToString
+                End If
+                If Draw Then e.Graphics.DrawString(Text, Font, Brushes.Black, New RectangleF(Left, CurrentPosition, Column.Width * Scale - 2, 3 * Height), Format)
+                Left += Column.Width * Scale
+            End If
+        Next
+        If Draw Then
+            If Row Is Nothing Then e.Graphics.DrawLine(Pens.Black, Left - Total * Scale, CurrentPosition + Height, Left, CurrentPosition + Height)
+            CurrentPosition += Height
+        End If
+        Return Height
+    End Function
+
+#End Region
+
+#Region " Results Tab "
+
+    Private Sub ExportButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportButton.Click, MenuItem3.Click
+        ExportResults()
+    End Sub
+
+    Private Sub ReportAllButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportAllButton.Click, MenuItem5.Click
+        ReportAll()
+    End Sub
+
+    Private Sub ReportSelectedButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportSelectedButton.Click
+        ReportSelected()
+    End Sub
+
+    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+        ' As on the delay tab, the grid goes back to the statistics rows first.
+        ResultsDataGrid.NavigateBack()
+        ReportSelected()
+    End Sub
+
+    Private Sub ClearMarkedButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearMarkedButton.Click, MenuItem6.Click
+        ClearMarkedResult()
+    End Sub
+
+    Private Sub ClearSelectedButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearSelectedButton.Click
+        ClearSelectedResults()
+    End Sub
+
+    Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
+        ResultsDataGrid.NavigateBack()
+        ClearSelectedResults()
+    End Sub
+
+    Private Sub ClearAllButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearAllButton.Click, MenuItem8.Click
+        ClearAllResults()
+    End Sub
+
+    Private Sub MenuItem24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem24.Click
+        SaveResults()
+    End Sub
+
+    Private Sub MenuItem25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem25.Click
+        LoadResults()
+    End Sub
+
+    Private Sub MenuItem26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem26.Click
+        AppendResults()
+    End Sub
+
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+        Dim i As Integer
+        For i = 0 To StatisticsList.Rows.Count - 1
+            StatisticsList.Rows.Item(i).Item("Select") = True
+        Next
+    End Sub
+
+    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+        Dim i As Integer
+        For i = 0 To StatisticsList.Rows.Count - 1
+            StatisticsList.Rows.Item(i).Item("Select") = False
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Operator name and DUT are shared with the delay reports, so the delay tab's editors serve.
+    ''' </summary>
+    Private Sub EditOperatorButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditOperatorButton.Click
+        DelayOperatorEditButton_Click(sender, e)
+    End Sub
+
+    Private Sub EditDUTButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditDUTButton.Click
+        DelayDUTEditButton_Click(sender, e)
+    End Sub
+
+    Private Sub MenuItem27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem27.Click
+        Dim Marked As DataRow = MarkedResult()
+        Dim Player As SoundPlayer
+        If Marked IsNot Nothing Then
+            If DegradedPlayer IsNot Nothing Then DegradedPlayer.Stop()
+            Player = New SoundPlayer(CStr(Marked("DegradedFile")))
+            ' Loaded here, a file that is no wave file is reported on this thread. Play alone loads
+            ' on a thread of its own, where under Mono a failure ends the program.
+            Player.Load()
+            Player.Play()
+            DegradedPlayer = Player
+            ' Under Mono without a sound device Play never ends and keeps a processor busy, so the
+            ' player is stopped once the recording's length has passed.
+            Threading.Tasks.Task.Delay(CInt(Marked("Length") * 1000) + 1000).ContinueWith(Sub(T) If DegradedPlayer Is Player Then Player.Stop())
+        End If
+    End Sub
+
+    Private Sub MenuItem45_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem45.Click
+        Dim Marked As DataRow = MarkedResult()
+        If Marked IsNot Nothing Then
+            FT_Analysis(Marked("DegradedFile"), AnalysisSetupFile)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The marked result row: the grid's current row while the grid shows the result rows of a
+    ''' statistics row. Returns Nothing after a warning when no result row is marked or its degraded
+    ''' file is missing (a run stores degraded signals only when "Store" is ticked).
+    ''' </summary>
+    Private Function MarkedResult() As DataRow
+        Dim Marked As BindingManagerBase = ResultsDataGrid.BindingContext(ResultsDataGrid.DataSource, ResultsDataGrid.DataMember)
+        If Marked.Count > 0 AndAlso Marked.Current.Row.Table Is ResultsList AndAlso File.Exists(Marked.Current("DegradedFile").ToString) Then
+            Return Marked.Current.Row
+        End If
+        MessageBox.Show("No degraded file of a marked result found.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        Return Nothing
+    End Function
+
+#End Region
 End Class

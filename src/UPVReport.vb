@@ -80,15 +80,22 @@ Public Class UPVReport
     End Sub
 
     Private Sub Document_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles Document.PrintPage
-        Dim Body As Rectangle = e.MarginBounds
+        Dim Margins As Rectangle = e.MarginBounds
         PageNumber += 1
+        ' Under Mono a printed page (not a preview) places text in points but lines and clips in
+        ' hundredths of an inch; drawn in points throughout, they agree.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not Document.PrintController.IsPreview Then
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            Margins = New Rectangle(CInt(Margins.X * 0.72), CInt(Margins.Y * 0.72), CInt(Margins.Width * 0.72), CInt(Margins.Height * 0.72))
+        End If
+        Dim Body As Rectangle = Margins
         If _HasFooter Then
             Dim FooterHeight As Integer = CInt(FooterFont.GetHeight(e.Graphics)) + 4
-            Dim Top As Integer = e.MarginBounds.Bottom - FooterHeight
+            Dim Top As Integer = Margins.Bottom - FooterHeight
             Dim PageText As String = "Page " & PageNumber.ToString()
-            e.Graphics.DrawLine(Pens.Black, e.MarginBounds.Left, Top, e.MarginBounds.Right, Top)
-            e.Graphics.DrawString(Date.Now.ToShortDateString(), FooterFont, Brushes.Black, e.MarginBounds.Left, Top + 2)
-            e.Graphics.DrawString(PageText, FooterFont, Brushes.Black, e.MarginBounds.Right - e.Graphics.MeasureString(PageText, FooterFont).Width, Top + 2)
+            e.Graphics.DrawLine(Pens.Black, Margins.Left, Top, Margins.Right, Top)
+            e.Graphics.DrawString(Date.Now.ToShortDateString(), FooterFont, Brushes.Black, Margins.Left, Top + 2)
+            e.Graphics.DrawString(PageText, FooterFont, Brushes.Black, Margins.Right - e.Graphics.MeasureString(PageText, FooterFont).Width, Top + 2)
             ' The body ends a little above the footer line.
             Body.Height -= FooterHeight + 8
         End If
