@@ -485,6 +485,57 @@ Partial Public Class Form1
             SignalDataView.Sort = "No ASC"
         End If
     End Sub
+
+    ''' <summary>
+    ''' The marked signal is the grid's current row. The grid shows SignalDataView sorted by No, so
+    ''' the position is mapped through the view to the row's index in SignalList.
+    ''' </summary>
+    Private Function MarkedSignal() As Integer
+        Return SignalList.Rows.IndexOf(SignalDataView(SignalDataGrid.CurrentRowIndex).Row)
+    End Function
+
+    Private Sub AddButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddButton.Click, MenuItem9.Click
+        AddSignal()
+    End Sub
+
+    Private Sub EditButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditButton.Click, MenuItem10.Click
+        If SignalDataGrid.CurrentRowIndex >= 0 Then EditSignal(MarkedSignal())
+    End Sub
+
+    Private Sub RemoveButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveButton.Click, MenuItem11.Click
+        If SignalDataGrid.CurrentRowIndex >= 0 Then DeleteSignal(MarkedSignal())
+        EnableUpDown()
+    End Sub
+
+    ''' <summary>
+    ''' Moves the marked signal by its No, then the grid cursor with it, so it stays marked.
+    ''' </summary>
+    Private Sub UpButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpButton.Click, MenuItem12.Click
+        If SignalDataGrid.CurrentRowIndex > 0 Then
+            MoveUp(SignalDataView(SignalDataGrid.CurrentRowIndex).Item("No"))
+            SignalDataGrid.CurrentRowIndex -= 1
+        End If
+    End Sub
+
+    Private Sub DownButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownButton.Click, MenuItem13.Click
+        If SignalDataGrid.CurrentRowIndex < SignalDataView.Count - 1 Then
+            MoveDown(SignalDataView(SignalDataGrid.CurrentRowIndex).Item("No"))
+            SignalDataGrid.CurrentRowIndex += 1
+        End If
+    End Sub
+
+    Private Sub SignalDataGrid_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SignalDataGrid.CurrentCellChanged
+        EnableUpDown()
+    End Sub
+
+    ''' <summary>
+    ''' Up and Down follow the grid's current row as Form1_Load and AddSignal set them, when the
+    ''' row changes and when the list changes under it.
+    ''' </summary>
+    Private Sub EnableUpDown()
+        UpButton.Enabled = SignalDataGrid.CurrentRowIndex > 0
+        DownButton.Enabled = SignalDataGrid.CurrentRowIndex < (SignalList.Rows.Count - 1)
+    End Sub
 #End Region
 
 End Class

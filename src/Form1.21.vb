@@ -429,6 +429,18 @@ Partial Public Class Form1
     End Sub
 
 
+    Private Sub MarkedButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MarkedButton.Click, MenuItem14.Click
+        RunMarked()
+    End Sub
+
+    Private Sub SelectedButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectedButton.Click, MenuItem15.Click
+        RunSelected()
+    End Sub
+
+    Private Sub AllButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllButton.Click, MenuItem16.Click
+        RunAll()
+    End Sub
+
     'Purpose: clear Results row with focus
     'output: Results tables, both RoundTripDelay and StatisticsRoundTripDelay
     Private Sub ClearMarkedResult()
@@ -609,6 +621,16 @@ Partial Public Class Form1
         End If
     End Sub
 
+    Private Sub DegradedBrowseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DegradedBrowseButton.Click
+        With FolderBrowserDialog1
+            ' As for the curves folder: the browser opens at the folder typed, cancel keeps it.
+            .SelectedPath = DegradedFolderTextBox.Text
+            If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+                DegradedFolderTextBox.Text = .SelectedPath
+            End If
+        End With
+    End Sub
+
     ''' <summary>
     ''' Fills ElapsedTime of each row with the seconds since the first row of the series, from the
     ''' rows' Time column. Slots of runs that did not complete are Nothing and are skipped.
@@ -664,6 +686,45 @@ Partial Public Class Form1
                             MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
             XMLData.Tables.Item("Signal").Clear()
         End If
+    End Sub
+
+    Private Sub MenuItem23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem23.Click
+        ClearSelectedSignals()
+        EnableUpDown()
+    End Sub
+
+    Private Sub MenuItem17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem17.Click
+        ClearAllSignals()
+        EnableUpDown()
+    End Sub
+
+    ''' <summary>
+    ''' Ticks Select of every signal; Deselect All below clears it.
+    ''' </summary>
+    Private Sub MenuItem21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem21.Click
+        For i As Integer = 0 To SignalList.Rows.Count - 1
+            SignalList.Rows.Item(i).Item("Select") = True
+        Next
+    End Sub
+
+    Private Sub MenuItem22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem22.Click
+        For i As Integer = 0 To SignalList.Rows.Count - 1
+            SignalList.Rows.Item(i).Item("Select") = False
+        Next
+    End Sub
+
+    Private Sub MenuItem18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem18.Click
+        SaveSignalList()
+    End Sub
+
+    Private Sub MenuItem19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem19.Click
+        LoadSignalList()
+        EnableUpDown()
+    End Sub
+
+    Private Sub MenuItem20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem20.Click
+        AppendSignalList()
+        EnableUpDown()
     End Sub
 
     Private Sub SaveSignalList()

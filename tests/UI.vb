@@ -24,6 +24,8 @@ Public Module UI
         Start()
         Seen.Clear()
         Pending.Clear()
+        ' The dialogs of earlier runs are closed; a file dialog shows its same window again.
+        Handled.Clear()
         For Each A As Action(Of Form) In Answers
             Pending.Enqueue(A)
         Next
