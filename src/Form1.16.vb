@@ -236,6 +236,9 @@ Partial Public Class Form1
         SignalDataView.Sort = "No ASC"
         SignalDataGrid.DataSource = SignalDataView
         ResultsDataGrid.SetDataBinding(XMLData, "Statistics")
+        ' Mono's DataGrid takes a current row only once it has a window handle, which the grid on
+        ' the Results tab lacks until shown; reading Handle creates it, as the runs set that row.
+        Dim ResultsGridHandle As IntPtr = ResultsDataGrid.Handle
         DelayResultDataGrid.SetDataBinding(XMLData, "DelayStatistics")
         UpButton.Enabled = SignalDataGrid.CurrentRowIndex > 0
         DownButton.Enabled = SignalDataGrid.CurrentRowIndex < SignalList.Rows.Count - 1

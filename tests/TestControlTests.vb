@@ -55,6 +55,13 @@ Public Class TestControlTests
         Return String.Join(",", List)
     End Function
 
+    ''' <summary>Sends a command or a query to the analyzer in a session of its own.</summary>
+    Private Shared Function Send(ByVal Message As String) As String
+        UPVRemote.InitiateUpx("localhost")
+        If Message.EndsWith("?") Then Send = UPVRemote.UPVQuery2(Message) Else UPVRemote.UPVCommand2(Message)
+        UPVRemote.CloseUpx()
+    End Function
+
     Private Shared Function Table(ByVal Main As Form1, ByVal Name As String) As DataTable
         Return CType(Main.ResultsDataGrid.DataSource, TableCollection).Tables(Name)
     End Function
@@ -135,6 +142,158 @@ Public Class TestControlTests
             Assert.Equal("1Alpha,2Beta,3Alpha,4Beta", Names(Main))
             Assert.True(Main.DownButton.Enabled)
         Finally
+            Discard(Main)
+        End Try
+    End Sub
+
+    ''' <summary>The run settings these tests rely on (others may have saved theirs).</summary>
+    Private Shared Sub RunSettings(ByVal Main As Form1, ByVal Repetitions As Integer)
+        Main.RepetitionNumericUpDown.Value = Repetitions
+        Main.IgnoreHighestNumericUpDown.Value = 0
+        Main.IgnoreLowestNumericUpDown.Value = 0
+        Main.AutoGainRadioButton.Checked = True
+        Main.MinLevelCheckBox.Checked = False
+        Main.StoreCheckBox.Checked = False
+        Main.ToResultsCheckBox.Checked = False
+        For Each Box As CheckBox In {Main.UplinkCheckBox, Main.DownlinkCheckBox, Main.NetLoopCheckBox, Main.MobileLoopCheckBox}
+            Box.Checked = False
+        Next
+    End Sub
+
+    ''' <summary>Rows of the table from index From on.</summary>
+    Private Shared Function NewRows(ByVal Main As Form1, ByVal Name As String, ByVal From As Integer) As List(Of DataRow)
+        Dim Rows As New List(Of DataRow)
+        Dim All As DataTable = Table(Main, Name)
+        For i As Integer = From To All.Rows.Count - 1
+            Rows.Add(All.Rows(i))
+        Next
+        Return Rows
+    End Function
+
+    <Fact>
+    Public Sub RunMarkedWithNoPathAsksAndMeasuresWithTheLoadedSetupAndStoresTheDegradedSignals()
+        Dim Degraded As String = Path.Combine(Folder, "Degraded")
+        If Directory.Exists(Degraded) Then Directory.Delete(Degraded, True)
+        Dim Main As Form1 = StartWith("Alpha", "Beta")
+        Try
+            Send("MMEMory:LOAD:STATe '" & Path.Combine(WorkingDir, "SpeechAnalysis_AD.set") & "'")
+            Dim Results As Integer = Table(Main, "Result").Rows.Count
+            Dim Statistics As Integer = Table(Main, "Statistics").Rows.Count
+            UI.Run(Sub()
+                       RunSettings(Main, 2)
+                       Main.StoreCheckBox.Checked = True
+                       Main.ToResultsCheckBox.Checked = True
+                       Main.SignalDataGrid.CurrentRowIndex = 1
+                       Main.DegradedBrowseButton.PerformClick()
+                   End Sub, UI.Choose(Degraded))
+            Assert.Equal(Degraded, Main.DegradedFolderTextBox.Text)
+
+            UI.Run(Sub() Main.MarkedButton.PerformClick(), UI.Press("Yes"), UI.Press("Yes"))
+            Assert.Contains("No path selected.", UI.Seen(0))
+            Assert.Contains(Degraded, UI.Seen(1))
+            Dim Rows As List(Of DataRow) = NewRows(Main, "Result", Results)
+            Assert.Equal(2, Rows.Count)
+            For Each Row As DataRow In Rows
+                Assert.Equal("Beta", Row("Signal"))
+                Assert.InRange(CDbl(Row("MOS")), 1.0, 5.0)
+            Next
+            Assert.Equal(0.0, CDbl(Rows(0)("ElapsedTime")))
+            Assert.True(CDbl(Rows(1)("ElapsedTime")) > 0)
+            Dim Statistic As DataRow = NewRows(Main, "Statistics", Statistics).Single()
+            Assert.Equal("Beta", Statistic("Signal"))
+            Assert.Equal((CDbl(Rows(0)("MOS")) + CDbl(Rows(1)("MOS"))) / 2, CDbl(Statistic("MOSAverage")), 6)
+            Assert.True(File.Exists(Path.Combine(Degraded, "Beta_1.wav")))
+            Assert.True(File.Exists(Path.Combine(Degraded, "Beta_2.wav")))
+            Assert.Equal(6, Main.TabControl1.SelectedIndex)
+
+            UI.Run(Sub() Main.MenuItem14.PerformClick(), UI.Press("No"))
+            Assert.Equal(Results + 2, Table(Main, "Result").Rows.Count)
+        Finally
+            Send("*RST")
+            Discard(Main)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Ticks the uplink path after typing its calibration values (the saves cancelled) and choosing
+    ''' the shipped speech analysis setup as the uplink setup.
+    ''' </summary>
+    Private Shared Sub TickUplink(ByVal Main As Form1)
+        UI.Run(Sub() Main.TabControl1.SelectedIndex = 0)
+        For Each Entry As Button In {Main.MobileInCalEnterButton1, Main.DecoderCalEnterButton1}
+            Dim mV As String = If(Entry Is Main.MobileInCalEnterButton1, "50", "500")
+            UI.Run(Sub() Entry.PerformClick(), UI.Fill(Of ValueEntry)(Sub(d)
+                                                                          d.ValueTextBox.Text = mV
+                                                                          d.OK_Button.PerformClick()
+                                                                      End Sub), UI.Answer(DialogResult.Cancel))
+        Next
+        UI.Run(Sub()
+                   Main.GenFiltCheckBox.Checked = False
+                   Main.UplinkSetupTextBox.Text = Path.Combine(WorkingDir, "SpeechAnalysis_AD.set")
+                   Main.TabControl1.SelectedIndex = 5
+                   Main.UplinkCheckBox.Checked = True
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RunSelectedAndAllLoadTheUplinkSetupAndAddAStatisticsRowPerSignalAndOneCombined()
+        Dim Main As Form1 = StartWith("Alpha", "Beta", "Gamma")
+        Try
+            UI.Run(Sub() RunSettings(Main, 1))
+            TickUplink(Main)
+            Signals(Main)(1)("Select") = False
+            Dim Results As Integer = Table(Main, "Result").Rows.Count
+            Dim Statistics As Integer = Table(Main, "Statistics").Rows.Count
+            Send("*RST")
+            UI.Run(Sub() Main.SelectedButton.PerformClick())
+            ' The uplink setup was loaded with the typed mobile input value as the reference.
+            Assert.Equal(0.05, Val(Send("SOURce:VOLTage:REFerence?")), 6)
+            Dim Rows As List(Of DataRow) = NewRows(Main, "Statistics", Statistics)
+            Assert.Equal({"Alpha", "Gamma", "2 signals average"}, Rows.Select(Function(r) CStr(r("Signal"))))
+            For Each Row As DataRow In NewRows(Main, "Result", Results)
+                Assert.Equal("Uplink", Row("Direction"))
+                Assert.InRange(CDbl(Row("MOS")), 1.0, 5.0)
+                Assert.Equal(Measurement.UplinkDelay / 48.0, CDbl(Row("AvgDelay")), 3)
+            Next
+
+            Statistics = Table(Main, "Statistics").Rows.Count
+            UI.Run(Sub() Main.MenuItem16.PerformClick())
+            Rows = NewRows(Main, "Statistics", Statistics)
+            Assert.Equal({"Alpha", "Beta", "Gamma", "3 signals average"}, Rows.Select(Function(r) CStr(r("Signal"))))
+            Assert.Equal(Rows(0)("SignalAverageIdentifier"), Rows(2)("SignalAverageIdentifier"))
+        Finally
+            Send("*RST")
+            Discard(Main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CancelInTheMeasuringWindowAbortsTheRun()
+        Dim Main As Form1 = StartWith("Alpha", "Beta")
+        Try
+            Send("MMEMory:LOAD:STATe '" & Path.Combine(WorkingDir, "SpeechAnalysis_AD.set") & "'")
+            Dim Results As Integer = Table(Main, "Result").Rows.Count
+            Dim Statistics As Integer = Table(Main, "Statistics").Rows.Count
+            Dim Box As Measuring = Nothing
+            UI.Run(Sub()
+                       RunSettings(Main, 5)
+                       Dim Watch As New Timer With {.Interval = 1}
+                       AddHandler Watch.Tick, Sub()
+                                                  For Each F As Form In Application.OpenForms
+                                                      If TypeOf F Is Measuring AndAlso F.Visible Then Box = F
+                                                  Next
+                                                  If Box IsNot Nothing Then Watch.Stop() : Box.BreakButton.PerformClick()
+                                              End Sub
+                       Watch.Start()
+                       Main.AllButton.PerformClick()
+                   End Sub, UI.Press("Yes"))
+            Assert.NotNull(Box)
+            Assert.False(Box.Visible)
+            ' Alpha is stopped before its statistics and Beta is not measured.
+            Assert.Equal(Statistics, Table(Main, "Statistics").Rows.Count)
+            Assert.DoesNotContain(NewRows(Main, "Result", Results), Function(r) r("Signal") = "Beta")
+        Finally
+            Send("*RST")
             Discard(Main)
         End Try
     End Sub
