@@ -458,7 +458,7 @@ Partial Public Class Form1
         ' The statistics row itself is deleted afterwards, because its identifier is read on every
         ' pass.
         While Not ResultAvgIdInd = -1
-            XMLData.Tables.Item("Result").Rows.Item(ResultAvgIdInd).Delete()
+            TableFindingsDataView(ResultAvgIdInd).Row.Delete()
             ResultAvgIdInd = TableFindingsDataView.Find(XMLData.Tables.Item("Statistics").Rows(ResultsDataGrid.CurrentRowIndex).Item("AverageIdentifier"))
         End While
         XMLData.Tables.Item("Statistics").Rows(ResultsDataGrid.CurrentRowIndex).Delete()
@@ -481,7 +481,7 @@ Partial Public Class Form1
         ' focused row is used as the index into DelayStatistics.
         ResultAvgIdInd = TableFindingsDataView.Find(XMLData.Tables.Item("DelayStatistics").Rows(ResultsDataGrid.CurrentRowIndex).Item("AverageIdentifier"))
         While Not ResultAvgIdInd = -1
-            XMLData.Tables.Item("DelayResult").Rows.Item(ResultAvgIdInd).Delete()
+            TableFindingsDataView(ResultAvgIdInd).Row.Delete()
             ResultAvgIdInd = TableFindingsDataView.Find(XMLData.Tables.Item("DelayStatistics").Rows(ResultsDataGrid.CurrentRowIndex).Item("AverageIdentifier"))
         End While
         XMLData.Tables.Item("DelayStatistics").Rows(ResultsDataGrid.CurrentRowIndex).Delete()
@@ -510,7 +510,7 @@ Partial Public Class Form1
                     If XMLData.Tables.Item("Statistics").Rows(StatRow).Item("Select") Then
                         ResultAvgIdInd = TableFindingsDataView.Find(XMLData.Tables.Item("Statistics").Rows(StatRow).Item("AverageIdentifier"))
                         While Not ResultAvgIdInd = -1
-                            XMLData.Tables.Item("Result").Rows.Item(ResultAvgIdInd).Delete()
+                            TableFindingsDataView(ResultAvgIdInd).Row.Delete()
                             ResultAvgIdInd = TableFindingsDataView.Find(XMLData.Tables.Item("Statistics").Rows(StatRow).Item("AverageIdentifier"))
                         End While
                         ' The array grows by one for each selected row. If no row is selected it
@@ -555,7 +555,7 @@ Partial Public Class Form1
                     If XMLData.Tables.Item("DelayStatistics").Rows(StatRow).Item("Select") Then
                         ResultAvgIdInd = TableFindingsDataView.Find(XMLData.Tables.Item("DelayStatistics").Rows(StatRow).Item("AverageIdentifier"))
                         While Not ResultAvgIdInd = -1
-                            XMLData.Tables.Item("DelayResult").Rows.Item(ResultAvgIdInd).Delete()
+                            TableFindingsDataView(ResultAvgIdInd).Row.Delete()
                             ResultAvgIdInd = TableFindingsDataView.Find(XMLData.Tables.Item("DelayStatistics").Rows(StatRow).Item("AverageIdentifier"))
                         End While
                         If SelectedRows Is Nothing Then ReDim SelectedRows(0) Else ReDim Preserve SelectedRows(SelectedRows.Length)

@@ -40,6 +40,7 @@ Public Class MonitorTests
             File.WriteAllLines(Setup, {"SOURce:FUNCtion PLAY", "SENSe:FUNCtion POLQa"})
             UI.Run(Sub()
                        Main.KeepMonitorCheckBox.Checked = True
+                       Main.TabControl1.SelectedTab = Main.TabPage1
                        Main.DecoderCalEnterButton1.PerformClick()
                        Main.MobileInCalEnterButton1.PerformClick()
                        Main.WavFileTextBox1.Text = Path.Combine(Program.WorkingDir, "CSS_32k_48kHz.wav")

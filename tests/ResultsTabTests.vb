@@ -101,7 +101,8 @@ Public Class ResultsTabTests
 
     <Fact>
     Public Sub ClearMarkedRemovesTheMarkedRowAndItsResults()
-        Measure(Main, "Alpha", 2)
+        ' Identifiers that sort against the table order: the view's order is not the table's.
+        Measure(Main, "Charlie", 2)
         Measure(Main, "Bravo", 2)
         UI.Run(Sub()
                    Main.ResultsDataGrid.CurrentRowIndex = 0
