@@ -11,6 +11,7 @@ Public Class DelayTabTests
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "DelayTabTests")
     Private ReadOnly Main As Form1
+    Private ReadOnly ClipboardProfile As String
 
     ''' <summary>
     ''' Starts the program without saved settings, enters the calibration values of the uplink and
@@ -23,6 +24,7 @@ Public Class DelayTabTests
         File.Delete(Path.Combine(WorkingDir, "setup.set"))
         File.Delete(Path.Combine(WorkingDir, "data.xml"))
         Main = Start()
+        ClipboardProfile = Analyzer("SYSTem:PROFile:CLIPboard?")
         UI.Run(Sub()
                    Main.MobileInCalEnterButton1.PerformClick()
                    Main.DecoderCalEnterButton1.PerformClick()
@@ -37,8 +39,15 @@ Public Class DelayTabTests
                Enter(1000 * Measurement.EncoderFullScale), UI.Press("Cancel"))
     End Sub
 
+    ''' <summary>
+    ''' Ends the program without its close sequence, so the clipboard profile that the curve
+    ''' screenshots set is put back here, and the settings a run saves are removed.
+    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Discard(Main)
+        Analyzer("SYSTem:PROFile:CLIPboard " & ClipboardProfile)
+        File.Delete(Path.Combine(WorkingDir, "setup.set"))
+        File.Delete(Path.Combine(WorkingDir, "data.xml"))
         Directory.Delete(Folder, True)
     End Sub
 
@@ -47,6 +56,17 @@ Public Class DelayTabTests
                                           D.ValueTextBox.Text = Millivolts.ToString()
                                           D.OK_Button.PerformClick()
                                       End Sub)
+    End Function
+
+    ''' <summary>Sends a command, or a query whose reply it returns, in a session of its own.</summary>
+    Private Shared Function Analyzer(ByVal Command As String) As String
+        Return UI.Run(Function()
+                          UPVRemote.InitiateUpx("localhost")
+                          Dim Reply As String = String.Empty
+                          If Command.EndsWith("?") Then Reply = UPVRemote.UPVQuery2(Command) Else UPVRemote.UPVCommand2(Command)
+                          UPVRemote.CloseUpx()
+                          Return Reply
+                      End Function)
     End Function
 
     Private Function InFolder(ByVal Name As String) As String
