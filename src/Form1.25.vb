@@ -370,8 +370,8 @@ Partial Public Class Form1
                 Success = False
                 NewRows = Nothing
                 If Loaded Then
-                    ' The identifier links the series' result rows with its statistics row. It
-                    ' sorts in the order the series are added, as ClearMarkedDelayResult expects.
+                    ' The identifier links the series' result rows with its statistics row; the
+                    ' milliseconds keep two series started within one second apart.
                     Identifier = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss.fff")
                     Success = DelayMeasurement.LengthRunMultiple(Direction(i), SpecialSpeedFactor(DelaySignalComboBox.SelectedIndex), _
                                                                  CInt(LengthUpDown.Value), MinSN, CDbl(IgnoreNumericUpDown.Value), _
