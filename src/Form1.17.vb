@@ -246,7 +246,7 @@ Partial Public Class Form1
 
         Dim Result As Double ' New in 6.06.
 
-        If DecoderCalValue < 3.0E+38 Then ' Modified in GA62
+        If EncoderCalValue < 3.0E+38 Then ' Modified in GA62
             UPVRemote.ResetUPVErrorInfo()
             UPVRemote.InitiateUpx("localhost")
             Result = Calib.MobileOutputCal(WorkingDir & IO.Path.DirectorySeparatorChar & "DownlinkCal.set", EncoderCalValue)

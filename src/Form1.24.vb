@@ -384,11 +384,11 @@ Partial Public Class Form1
         DecoderCalBrowse()
     End Sub
 
-    Private Sub DecoderCalBrowseButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DecoderCalBrowseButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DecoderCalBrowseButton2.Click
         DecoderCalBrowse()
     End Sub
 
-    Private Sub EncoderCalBrowseButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EncoderCalBrowseButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EncoderCalBrowseButton1.Click
         EncoderCalBrowse()
     End Sub
 
@@ -404,7 +404,7 @@ Partial Public Class Form1
         MobileInCalBrowse()
     End Sub
 
-    Private Sub MobileOutCalBrowseButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MobileOutCalBrowseButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MobileOutCalBrowseButton1.Click
         MobileOutCalBrowse()
     End Sub
 
@@ -449,7 +449,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ShowDownlinkSchematicButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowDownlinkSchematicButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowDownlinkSchematicButton.Click
         If CSRadioButton2.Checked = True Then
             ShowSchematic("Downlink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "downlink.gif")
         ElseIf MSRadioButton2.Checked = True Then
@@ -459,7 +459,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ShowDownlinkInstructionsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowDownlinkInstructionsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowDownlinkInstructionsButton.Click
         If CSRadioButton2.Checked = True Then
             ShowInstructions("Downlink Measurement", ProgramDir & IO.Path.DirectorySeparatorChar & "downlink.txt")
         ElseIf MSRadioButton2.Checked = True Then
@@ -520,7 +520,7 @@ Partial Public Class Form1
         If dBFSUpDown4.Value <> dBFSUpDown1.Value Then dBFSUpDown4.Value = dBFSUpDown1.Value
     End Sub
 
-    Private Sub dBFSUpDown2_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dBFSUpDown2_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dBFSUpDown2.ValueChanged
         If dBFSUpDown1.Value <> dBFSUpDown2.Value Then dBFSUpDown1.Value = dBFSUpDown2.Value
         If dBFSUpDown3.Value <> dBFSUpDown2.Value Then dBFSUpDown3.Value = dBFSUpDown2.Value
         If dBFSUpDown4.Value <> dBFSUpDown2.Value Then dBFSUpDown4.Value = dBFSUpDown2.Value
@@ -546,7 +546,7 @@ Partial Public Class Form1
         ClearWavFileTextBoxes()
     End Sub
 
-    Private Sub WavFileClearButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub WavFileClearButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WavFileClearButton2.Click
         ClearWavFileTextBoxes()
     End Sub
 
@@ -562,7 +562,7 @@ Partial Public Class Form1
         WavFileBrowse()
     End Sub
 
-    Private Sub WavFileBrowseButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub WavFileBrowseButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WavFileBrowseButton2.Click
         WavFileBrowse()
     End Sub
 
@@ -578,7 +578,7 @@ Partial Public Class Form1
         DecoderCalibration()
     End Sub
 
-    Private Sub DecoderCalButton32_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DecoderCalButton32_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DecoderCalButton32.Click
         DecoderCalibration()
     End Sub
 
@@ -586,7 +586,7 @@ Partial Public Class Form1
         DecoderCalibration()
     End Sub
 
-    Private Sub EncoderCalButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EncoderCalButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EncoderCalButton1.Click
         EncoderCalibration()
     End Sub
 
@@ -594,7 +594,7 @@ Partial Public Class Form1
         EncoderCalibration()
     End Sub
 
-    Private Sub MobileOutCalButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MobileOutCalButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MobileOutCalButton.Click
         MobileOutputCalibration()
     End Sub
 
@@ -610,7 +610,7 @@ Partial Public Class Form1
         LoadUplinkSetup(StartCheckBox.Checked)
     End Sub
 
-    Private Sub DownlinkSetupLoadButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DownlinkSetupLoadButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownlinkSetupLoadButton.Click
         LoadDownlinkSetup(StartCheckBox.Checked)
     End Sub
 
@@ -626,7 +626,7 @@ Partial Public Class Form1
         BrowseUplinkSetup()
     End Sub
 
-    Private Sub DownlinkSetupBrowseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DownlinkSetupBrowseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownlinkSetupBrowseButton.Click
         BrowseDownlinkSetup()
     End Sub
 
@@ -686,7 +686,7 @@ Partial Public Class Form1
         UplinkIOCalibration()
     End Sub
 
-    Private Sub DownlinkIOCalButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DownlinkIOCalButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownlinkIOCalButton.Click
         DownlinkIOCalibration()
     End Sub
 
@@ -729,7 +729,11 @@ Partial Public Class Form1
         GenFiltBrowse()
     End Sub
 
-    Private Sub AnFiltBrowseButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AnFiltBrowseButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnFiltBrowseButton1.Click
+        AnFiltBrowse()
+    End Sub
+
+    Private Sub AnFiltBrowseButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnFiltBrowseButton2.Click
         AnFiltBrowse()
     End Sub
 
@@ -737,7 +741,7 @@ Partial Public Class Form1
         UplinkIOSpeechCalibration()
     End Sub
 
-    Private Sub DownlinkIOSpeechCalButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DownlinkIOSpeechCalButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownlinkIOSpeechCalButton.Click
         DownlinkIOSpeechCalibration()
     End Sub
 
@@ -761,11 +765,11 @@ Partial Public Class Form1
         AnFiltTextBox2.Text = AnFiltTextBox1.Text
     End Sub
 
-    Private Sub AnFiltTextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AnFiltTextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnFiltTextBox2.TextChanged
         AnFiltTextBox1.Text = AnFiltTextBox2.Text
     End Sub
 
-    Private Sub AnFiltCheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AnFiltCheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnFiltCheckBox2.CheckedChanged
         AnFiltCheckBox1.Checked = AnFiltCheckBox2.Checked
         If AnFiltCheckBox1.Checked And AnFiltTextBox1.Text = String.Empty Then AnFiltBrowse()
     End Sub
@@ -790,7 +794,7 @@ Partial Public Class Form1
         If FSCheckBox4.Checked <> FSCheckBox1.Checked Then FSCheckBox4.Checked = FSCheckBox1.Checked
     End Sub
 
-    Private Sub FSCheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FSCheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FSCheckBox2.CheckedChanged
         If FSCheckBox1.Checked <> FSCheckBox2.Checked Then FSCheckBox1.Checked = FSCheckBox2.Checked
         If FSCheckBox3.Checked <> FSCheckBox2.Checked Then FSCheckBox3.Checked = FSCheckBox2.Checked
         If FSCheckBox4.Checked <> FSCheckBox2.Checked Then FSCheckBox4.Checked = FSCheckBox2.Checked
@@ -817,6 +821,24 @@ Partial Public Class Form1
         If PlaySingleRadioButton3.Checked <> PlaySingleRadioButton1.Checked Then PlaySingleRadioButton3.Checked = PlaySingleRadioButton1.Checked
         If PlaySingleRadioButton4.Checked <> PlaySingleRadioButton1.Checked Then PlaySingleRadioButton4.Checked = PlaySingleRadioButton1.Checked
         If PlaySingleRadioButton5.Checked <> PlaySingleRadioButton1.Checked Then PlaySingleRadioButton5.Checked = PlaySingleRadioButton1.Checked
+    End Sub
+
+    ''' <summary>
+    ''' Choosing Single or Cont. on any tab is passed on to the other four the same way, so the
+    ''' five pairs always show the one state.
+    ''' </summary>
+    Private Sub PlaySingleRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlaySingleRadioButton2.CheckedChanged, PlaySingleRadioButton3.CheckedChanged, PlaySingleRadioButton4.CheckedChanged, PlaySingleRadioButton5.CheckedChanged
+        If CType(sender, RadioButton).Checked Then PlaySingleRadioButton1.Checked = True
+    End Sub
+
+    Private Sub PlayContRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlayContRadioButton1.CheckedChanged, PlayContRadioButton2.CheckedChanged, PlayContRadioButton3.CheckedChanged, PlayContRadioButton4.CheckedChanged, PlayContRadioButton5.CheckedChanged
+        If CType(sender, RadioButton).Checked Then
+            If Not PlayContRadioButton1.Checked Then PlayContRadioButton1.Checked = True
+            If Not PlayContRadioButton2.Checked Then PlayContRadioButton2.Checked = True
+            If Not PlayContRadioButton3.Checked Then PlayContRadioButton3.Checked = True
+            If Not PlayContRadioButton4.Checked Then PlayContRadioButton4.Checked = True
+            If Not PlayContRadioButton5.Checked Then PlayContRadioButton5.Checked = True
+        End If
     End Sub
 
 #End Region

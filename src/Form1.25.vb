@@ -281,6 +281,37 @@ Partial Public Class Form1
         End If
     End Sub
 
+    ''' <summary>
+    ''' Same rule for the CS, MS and CMW buttons of the four tabs: checking one checks its three
+    ''' twins, so every tab shows the same connection type.
+    ''' </summary>
+    Private Sub CSRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CSRadioButton1.CheckedChanged, CSRadioButton2.CheckedChanged, CSRadioButton3.CheckedChanged, CSRadioButton4.CheckedChanged
+        If CType(sender, RadioButton).Checked Then
+            If Not CSRadioButton1.Checked Then CSRadioButton1.Checked = True
+            If Not CSRadioButton2.Checked Then CSRadioButton2.Checked = True
+            If Not CSRadioButton3.Checked Then CSRadioButton3.Checked = True
+            If Not CSRadioButton4.Checked Then CSRadioButton4.Checked = True
+        End If
+    End Sub
+
+    Private Sub MSRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MSRadioButton1.CheckedChanged, MSRadioButton2.CheckedChanged, MSRadioButton3.CheckedChanged, MSRadioButton4.CheckedChanged
+        If CType(sender, RadioButton).Checked Then
+            If Not MSRadioButton1.Checked Then MSRadioButton1.Checked = True
+            If Not MSRadioButton2.Checked Then MSRadioButton2.Checked = True
+            If Not MSRadioButton3.Checked Then MSRadioButton3.Checked = True
+            If Not MSRadioButton4.Checked Then MSRadioButton4.Checked = True
+        End If
+    End Sub
+
+    Private Sub CMWRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CMWRadioButton1.CheckedChanged, CMWRadioButton2.CheckedChanged, CMWRadioButton3.CheckedChanged, CMWRadioButton4.CheckedChanged
+        If CType(sender, RadioButton).Checked Then
+            If Not CMWRadioButton1.Checked Then CMWRadioButton1.Checked = True
+            If Not CMWRadioButton2.Checked Then CMWRadioButton2.Checked = True
+            If Not CMWRadioButton3.Checked Then CMWRadioButton3.Checked = True
+            If Not CMWRadioButton4.Checked Then CMWRadioButton4.Checked = True
+        End If
+    End Sub
+
     Private Sub MinSNUpDown_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MinSNUpDown.ValueChanged
         ' Kept as a Double field, so later code reads the threshold without touching the control.
         MinSN = MinSNUpDown.Value

@@ -689,7 +689,7 @@ Partial Public Class Form1
         Me.dBFSUpDown1.Name = "dBFSUpDown1"
         Me.dBFSUpDown1.Size = New System.Drawing.Size(64, 21)
         Me.dBFSUpDown1.TabIndex = 19
-        Me.dBFSUpDown1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.dBFSUpDown1.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.dBFSUpDown1, "FS peak voltage of signal in terms of dBFS at the mobile input")
         '
         'Label9

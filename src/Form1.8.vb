@@ -33,7 +33,7 @@ Partial Public Class Form1
         Me.dBFSUpDown3.Name = "dBFSUpDown3"
         Me.dBFSUpDown3.Size = New System.Drawing.Size(64, 21)
         Me.dBFSUpDown3.TabIndex = 17
-        Me.dBFSUpDown3.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.dBFSUpDown3.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.dBFSUpDown3, "FS peak voltage of signal in terms of dBFS at the mobile input")
         '
         'Label11
@@ -232,7 +232,7 @@ Partial Public Class Form1
         Me.dBFSUpDown4.Name = "dBFSUpDown4"
         Me.dBFSUpDown4.Size = New System.Drawing.Size(64, 21)
         Me.dBFSUpDown4.TabIndex = 17
-        Me.dBFSUpDown4.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.dBFSUpDown4.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.dBFSUpDown4, "FS peak voltage of signal in terms of dBFS at the encoder input")
         '
         'Label13
@@ -411,7 +411,7 @@ Partial Public Class Form1
         Me.dBFSUpDown2.Name = "dBFSUpDown2"
         Me.dBFSUpDown2.Size = New System.Drawing.Size(64, 21)
         Me.dBFSUpDown2.TabIndex = 21
-        Me.dBFSUpDown2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.dBFSUpDown2.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.dBFSUpDown2, "FS peak voltage of signal in terms of dBFS at the encoder input")
         '
         'Label6

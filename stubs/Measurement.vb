@@ -14,10 +14,11 @@ Public Class Measurement
     Public Const SampleRate As Integer = 48000
     ' The set-up the analyzer is wired to: full-scale peak volts of the decoder output (at input 2),
     ' the encoder input (fed from output 2), the mobile input (fed from output 1) and the mobile
-    ' output (at input 1).
+    ' output (at input 1). Each path saturates above -20 dBV of generator peak, where the in/out
+    ' speech calibration's sweep expects it.
     Public Const DecoderFullScale As Double = 0.5
     Public Const EncoderFullScale As Double = 0.2
-    Public Const MobileInFullScale As Double = 0.05
+    Public Const MobileInFullScale As Double = 0.25
     Public Const MobileOutFullScale As Double = 1.0
     ' Path delays in samples: uplink (output 1 to input 2), downlink (2 to 1), network loop (1 to 1),
     ' mobile loop (2 to 2).

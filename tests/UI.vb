@@ -113,6 +113,9 @@ Public Module UI
         For Each F As Form In Open
             If F.Visible AndAlso F.Modal AndAlso Not Handled.Contains(F) Then
                 Handled.Add(F)
+                ' It may also be hidden and shown again between two ticks.
+                RemoveHandler F.VisibleChanged, AddressOf Forget
+                AddHandler F.VisibleChanged, AddressOf Forget
                 Seen.Add(Describe(F))
                 If Pending.Count = 0 Then
                     If Unexpected Is Nothing Then Unexpected = Describe(F)
@@ -133,6 +136,10 @@ Public Module UI
                 Return
             End If
         Next
+    End Sub
+
+    Private Sub Forget(ByVal sender As Object, ByVal e As EventArgs)
+        If Not CType(sender, Form).Visible Then Handled.Remove(CType(sender, Form))
     End Sub
 
     Private Function Describe(ByVal F As Form) As String
