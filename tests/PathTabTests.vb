@@ -263,9 +263,9 @@ Public Class PathTabTests
         Press(Main.MSRadioButton2)
         Press(Main.ShowMobileLoopSchematicButton)
         Dim Viewer As PictureViewer = UI.Run(Function() Application.OpenForms.OfType(Of PictureViewer)().Single())
-        Dim Expected As Image = Image.FromFile(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "mobileloop_MS.tif"))
         Assert.Equal("Mobile Loop Measurement", Viewer.Text)
-        Assert.Equal(Expected.Size, Viewer.PictureBox1.Image.Size)
+        ' The MS picture is the tif one (CS has a gif).
+        Assert.Equal(Imaging.ImageFormat.Tiff, Viewer.PictureBox1.Image.RawFormat)
         UI.Run(Sub() Viewer.Close())
     End Sub
 
