@@ -277,7 +277,7 @@ Partial Public Class Form1
         Me.DelaydBFSUpDown.Name = "DelaydBFSUpDown"
         Me.DelaydBFSUpDown.Size = New System.Drawing.Size(48, 21)
         Me.DelaydBFSUpDown.TabIndex = 1
-        Me.DelaydBFSUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.DelaydBFSUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.DelaydBFSUpDown, "FS peak voltage of signal in terms of dBFS at the encoder input")
         Me.Label41.Location = New System.Drawing.Point(8, 40)
         Me.Label41.Name = "Label41"
@@ -509,7 +509,7 @@ Partial Public Class Form1
         Me.PreconditiondBFSNumericUpDown.Name = "PreconditiondBFSNumericUpDown"
         Me.PreconditiondBFSNumericUpDown.Size = New System.Drawing.Size(48, 21)
         Me.PreconditiondBFSNumericUpDown.TabIndex = 31
-        Me.PreconditiondBFSNumericUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.PreconditiondBFSNumericUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.PreconditiondBFSNumericUpDown, "FS peak voltage of signal in terms of dBFS at the encoder input")
         Me.ExportSelectedButton.Location = New System.Drawing.Point(8, 8)
         Me.ExportSelectedButton.Name = "ExportSelectedButton"

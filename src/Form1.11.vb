@@ -204,7 +204,7 @@ Partial Public Class Form1
         Me.MLSubtractUpDown.Name = "MLSubtractUpDown"
         Me.MLSubtractUpDown.Size = New System.Drawing.Size(64, 21)
         Me.MLSubtractUpDown.TabIndex = 3
-        Me.MLSubtractUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.MLSubtractUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         'Label54
         Me.Label54.Location = New System.Drawing.Point(8, 136)
         Me.Label54.Name = "Label54"
@@ -226,7 +226,7 @@ Partial Public Class Form1
         Me.NLSubtractUpDown.Name = "NLSubtractUpDown"
         Me.NLSubtractUpDown.Size = New System.Drawing.Size(64, 21)
         Me.NLSubtractUpDown.TabIndex = 2
-        Me.NLSubtractUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NLSubtractUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         'Label52
         Me.Label52.Location = New System.Drawing.Point(8, 104)
         Me.Label52.Name = "Label52"
@@ -248,7 +248,7 @@ Partial Public Class Form1
         Me.DLSubtractUpDown.Name = "DLSubtractUpDown"
         Me.DLSubtractUpDown.Size = New System.Drawing.Size(64, 21)
         Me.DLSubtractUpDown.TabIndex = 1
-        Me.DLSubtractUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.DLSubtractUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         'Label50
         Me.Label50.Location = New System.Drawing.Point(8, 72)
         Me.Label50.Name = "Label50"
@@ -270,7 +270,7 @@ Partial Public Class Form1
         Me.ULSubtractUpDown.Name = "ULSubtractUpDown"
         Me.ULSubtractUpDown.Size = New System.Drawing.Size(64, 21)
         Me.ULSubtractUpDown.TabIndex = 0
-        Me.ULSubtractUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.ULSubtractUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         'Label47
         Me.Label47.Location = New System.Drawing.Point(8, 40)
         Me.Label47.Name = "Label47"
@@ -328,7 +328,7 @@ Partial Public Class Form1
         Me.MinSNUpDown.Name = "MinSNUpDown"
         Me.MinSNUpDown.Size = New System.Drawing.Size(40, 21)
         Me.MinSNUpDown.TabIndex = 6
-        Me.MinSNUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.MinSNUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.MinSNUpDown.Value = New Decimal(New Integer() {2, 0, 0, 0})
         'Label57
         Me.Label57.Location = New System.Drawing.Point(152, 16)
@@ -344,7 +344,7 @@ Partial Public Class Form1
         Me.LengthUpDown.Name = "LengthUpDown"
         Me.LengthUpDown.Size = New System.Drawing.Size(64, 21)
         Me.LengthUpDown.TabIndex = 4
-        Me.LengthUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.LengthUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.LengthUpDown.Value = New Decimal(New Integer() {1024, 0, 0, 0})
         'Label55
         Me.Label55.Location = New System.Drawing.Point(8, 16)
@@ -374,7 +374,7 @@ Partial Public Class Form1
         Me.SpeedFactorUpDown.Name = "SpeedFactorUpDown"
         Me.SpeedFactorUpDown.Size = New System.Drawing.Size(64, 21)
         Me.SpeedFactorUpDown.TabIndex = 0
-        Me.SpeedFactorUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.SpeedFactorUpDown.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.SpeedFactorUpDown.Value = New Decimal(New Integer() {2, 0, 0, 0})
         'Label44
         Me.Label44.Location = New System.Drawing.Point(8, 48)
