@@ -34,27 +34,27 @@ Partial Public Class Form1
             PrintLine(2, "UPV_1GA50_SETUP")
 
             PrintLine(2, DecoderCalFileTextBox1.Text)
-            If DecoderCalValue <> Double.NaN Then
+            If Not Double.IsNaN(DecoderCalValue) Then
                 PrintLine(2, DecoderCalValue.ToString)
             Else
                 PrintLine(2, "")
             End If
 
             PrintLine(2, EncoderCalFileTextBox1.Text)
-            If EncoderCalValue <> Double.NaN Then
+            If Not Double.IsNaN(EncoderCalValue) Then
                 PrintLine(2, EncoderCalValue.ToString)
             Else
                 PrintLine(2, "")
             End If
 
             PrintLine(2, MobileInCalFileTextBox1.Text)
-            If MobileInCalValue <> Double.NaN Then
+            If Not Double.IsNaN(MobileInCalValue) Then
                 PrintLine(2, MobileInCalValue.ToString)
             Else
                 PrintLine(2, "")
             End If
             PrintLine(2, MobileOutCalFileTextBox1.Text)
-            If MobileOutCalValue <> Double.NaN Then
+            If Not Double.IsNaN(MobileOutCalValue) Then
                 PrintLine(2, MobileOutCalValue.ToString)
             Else
                 PrintLine(2, "")

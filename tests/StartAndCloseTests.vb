@@ -50,6 +50,7 @@ Public Class StartAndCloseTests
 
     <Fact>
     Public Sub CloseRestoresTheClipboardProfileAndSavesTheStateThatTheNextStartShows()
+        File.Delete(Path.Combine(WorkingDir, "setup.set"))
         Dim Main As Form1 = Start()
         Dim Profile As String = ClipboardProfile()
         Assert.NotEqual(Profile, ClipboardProfile(Path.Combine(WorkingDir, "SmallHardcopy.gpf")))
@@ -62,6 +63,7 @@ Public Class StartAndCloseTests
         Assert.True(File.Exists(Path.Combine(WorkingDir, "data.xml")))
         Main = Start()
         Assert.Equal(7D, Main.RepetitionNumericUpDown.Value)
+        Assert.Equal("", Main.DecoderCalValueTextBox1.Text)
         Assert.Equal("speech", CType(Main.SignalDataGrid.DataSource, DataView)(0)("Name"))
         Discard(Main)
         File.Delete(Path.Combine(WorkingDir, "data.xml"))
