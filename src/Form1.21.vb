@@ -477,14 +477,14 @@ Partial Public Class Form1
 
         TableFindingsDataView.Sort = "AverageIdentifier"
 
-        ' This works the same way as ClearMarkedResult, but on the delay tables. ResultsDataGrid's
+        ' This works the same way as ClearMarkedResult, but on the delay tables. DelayResultDataGrid's
         ' focused row is used as the index into DelayStatistics.
-        ResultAvgIdInd = TableFindingsDataView.Find(XMLData.Tables.Item("DelayStatistics").Rows(ResultsDataGrid.CurrentRowIndex).Item("AverageIdentifier"))
+        ResultAvgIdInd = TableFindingsDataView.Find(XMLData.Tables.Item("DelayStatistics").Rows(DelayResultDataGrid.CurrentRowIndex).Item("AverageIdentifier"))
         While Not ResultAvgIdInd = -1
             TableFindingsDataView(ResultAvgIdInd).Row.Delete()
-            ResultAvgIdInd = TableFindingsDataView.Find(XMLData.Tables.Item("DelayStatistics").Rows(ResultsDataGrid.CurrentRowIndex).Item("AverageIdentifier"))
+            ResultAvgIdInd = TableFindingsDataView.Find(XMLData.Tables.Item("DelayStatistics").Rows(DelayResultDataGrid.CurrentRowIndex).Item("AverageIdentifier"))
         End While
-        XMLData.Tables.Item("DelayStatistics").Rows(ResultsDataGrid.CurrentRowIndex).Delete()
+        XMLData.Tables.Item("DelayStatistics").Rows(DelayResultDataGrid.CurrentRowIndex).Delete()
         For Row As Integer = 0 To XMLData.Tables.Item("DelayStatistics").Rows.Count - 1
             XMLData.Tables.Item("DelayStatistics").Rows(Row).Item("No") = Row + 1
         Next

@@ -162,9 +162,11 @@ Public Class DelayTabTests
         RunUplinkAndMobileLoop(1)
         UI.Run(Sub()
                    Main.TabControl1.SelectedIndex = 8
+                   Main.DelayResultDataGrid.CurrentRowIndex = 1
                    Main.DelayClearMarkedButton8.PerformClick()
                End Sub)
         Assert.Equal(1, Table("DelayStatistics").Rows.Count)
+        Assert.Equal("Uplink", Table("DelayStatistics").Rows(0)("Direction"))
         Assert.Equal(1, Table("DelayResult").Rows.Count)
         Assert.Single(Table("DelayStatistics").Rows(0).GetChildRows("DelayStatisticsDelayResult"))
     End Sub
