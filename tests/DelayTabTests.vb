@@ -131,7 +131,7 @@ Public Class DelayTabTests
     <Fact>
     Public Sub ExportSelectedWritesOnlyTheTickedSeries()
         RunUplinkAndMobileLoop(1)
-        Table("DelayStatistics").Rows(0)("Select") = False
+        UI.Run(Sub() Table("DelayStatistics").Rows(0)("Select") = False)
         Dim Export As String = InFolder("delays.txt")
         UI.Run(Sub()
                    Main.TabControl1.SelectedIndex = 8

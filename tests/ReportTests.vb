@@ -119,8 +119,10 @@ Public Class ReportTests
         Assert.Contains("Delay Results", Page)
         Assert.Equal(3, Order(Page, "Uplink").Length)
         Assert.Contains("Curve File", Page)
-        Data.Tables("DelayResult").Clear()
-        Data.Tables("DelayStatistics").Clear()
+        UI.Run(Sub()
+                   Data.Tables("DelayResult").Clear()
+                   Data.Tables("DelayStatistics").Clear()
+               End Sub)
     End Sub
 
 End Class

@@ -112,7 +112,7 @@ Public Class TestControlTests
             Assert.Equal("1Alpha,2Beta,3Gamma", Names(Main))
 
             UI.Run(Sub() Main.MenuItem21.PerformClick())
-            Signals(Main)(1)("Select") = False
+            UI.Run(Sub() Signals(Main)(1)("Select") = False)
             UI.Run(Sub() Main.MenuItem23.PerformClick())
             Assert.Equal("1Beta", Names(Main))
             Assert.False(Main.UpButton.Enabled)
@@ -241,7 +241,7 @@ Public Class TestControlTests
         Try
             UI.Run(Sub() RunSettings(Main, 1))
             TickUplink(Main)
-            Signals(Main)(1)("Select") = False
+            UI.Run(Sub() Signals(Main)(1)("Select") = False)
             Dim Results As Integer = Table(Main, "Result").Rows.Count
             Dim Statistics As Integer = Table(Main, "Statistics").Rows.Count
             Send("*RST")

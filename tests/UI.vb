@@ -17,6 +17,7 @@ Public Module UI
     Private Marshaller As Control
     Private ReadOnly Pending As New Queue(Of Action(Of Form))
     Private ReadOnly Handled As New HashSet(Of Form)
+    Private Candidate As Form = Nothing
     Private Unexpected As String = Nothing
     Private AnswerFailure As Exception = Nothing
 
@@ -107,37 +108,41 @@ Public Module UI
 
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         ' A dialog object shown again (file dialogs are reused) is a new dialog to answer.
-        Handled.RemoveWhere(Function(F As Form) Not F.Visible)
-        Dim Open As New List(Of Form)
-        For Each F As Form In Application.OpenForms
-            Open.Add(F)
+        Handled.RemoveWhere(Function(Shown As Form) Not Shown.Visible)
+        ' Only the innermost dialog can be answered, and only once it has stayed the innermost for a
+        ' whole tick: a dialog that another one's Load opens is then met, and answered, first.
+        Dim F As Form = Nothing
+        For Each Open As Form In Application.OpenForms
+            If Open.Visible AndAlso Open.Modal Then F = Open
         Next
-        For Each F As Form In Open
-            If F.Visible AndAlso F.Modal AndAlso Not Handled.Contains(F) Then
-                Handled.Add(F)
-                ' It may also be hidden and shown again between two ticks.
-                RemoveHandler F.VisibleChanged, AddressOf Forget
-                AddHandler F.VisibleChanged, AddressOf Forget
-                Seen.Add(Describe(F))
-                If Pending.Count = 0 Then
-                    If Unexpected Is Nothing Then Unexpected = Describe(F)
-                    F.DialogResult = DialogResult.Cancel
-                Else
-                    ' The answer runs after this tick returns, so a dialog that the answer opens
-                    ' is met by the next tick.
-                    Dim Answer As Action(Of Form) = Pending.Dequeue()
-                    F.BeginInvoke(New MethodInvoker(Sub()
-                                                        Try
-                                                            Answer(F)
-                                                        Catch ex As Exception
-                                                            If AnswerFailure Is Nothing Then AnswerFailure = ex
-                                                            F.DialogResult = DialogResult.Cancel
-                                                        End Try
-                                                    End Sub))
-                End If
-                Return
+        If F Is Nothing OrElse Handled.Contains(F) Then
+            Candidate = Nothing
+        ElseIf F IsNot Candidate Then
+            Candidate = F
+        Else
+            Candidate = Nothing
+            Handled.Add(F)
+            ' It may also be hidden and shown again between two ticks.
+            RemoveHandler F.VisibleChanged, AddressOf Forget
+            AddHandler F.VisibleChanged, AddressOf Forget
+            Seen.Add(Describe(F))
+            If Pending.Count = 0 Then
+                If Unexpected Is Nothing Then Unexpected = Describe(F)
+                F.DialogResult = DialogResult.Cancel
+            Else
+                ' The answer runs after this tick returns, so a dialog that the answer opens
+                ' is met by the next tick.
+                Dim Answer As Action(Of Form) = Pending.Dequeue()
+                F.BeginInvoke(New MethodInvoker(Sub()
+                                                    Try
+                                                        Answer(F)
+                                                    Catch ex As Exception
+                                                        If AnswerFailure Is Nothing Then AnswerFailure = ex
+                                                        F.DialogResult = DialogResult.Cancel
+                                                    End Try
+                                                End Sub))
             End If
-        Next
+        End If
     End Sub
 
     Private Sub Forget(ByVal sender As Object, ByVal e As EventArgs)
