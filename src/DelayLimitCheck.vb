@@ -66,12 +66,7 @@ Public Class DelayLimitCheck
         LimitFileTextBox.Text = DelayLimitFile
         If DelayLimitFile = String.Empty Then LimitFileTextBox.Text = LimitChecks.DefaultLimitFile("DelayLimits.txt")
 
-        Dim Indices As New ArrayList
-        If Not SelectedIndex Is Nothing Then
-            For Each Index As Integer In SelectedIndex
-                If Index >= 0 And Index < StatisticsTable.Rows.Count Then Indices.Add(Index)
-            Next
-        End If
+        Dim Indices As ArrayList = LimitChecks.ValidIndices(SelectedIndex, StatisticsTable.Rows.Count)
         If Indices.Count = 0 Then
             MessageBox.Show("No delay results are selected, so there is nothing to check.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return

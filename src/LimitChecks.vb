@@ -60,6 +60,19 @@ Friend Module LimitChecks
     End Function
 
     ''' <summary>
+    ''' The indices of SelectedIndex that name one of RowCount rows; SelectedIndex may be Nothing.
+    ''' </summary>
+    Friend Function ValidIndices(ByVal SelectedIndex() As Integer, ByVal RowCount As Integer) As ArrayList
+        Dim Indices As New ArrayList
+        If Not SelectedIndex Is Nothing Then
+            For Each Index As Integer In SelectedIndex
+                If Index >= 0 And Index < RowCount Then Indices.Add(Index)
+            Next
+        End If
+        Return Indices
+    End Function
+
+    ''' <summary>
     ''' The verdict of one checked value.
     ''' </summary>
     Friend Function Verdict(ByVal Passed As Boolean) As String

@@ -80,12 +80,7 @@ Public Class MOSLimitCheck
         LimitFileTextBox.Text = MOSLimitFile
         If MOSLimitFile = String.Empty Then LimitFileTextBox.Text = LimitChecks.DefaultLimitFile("MOSLimits.txt")
 
-        Dim Indices As New ArrayList
-        If Not SelectedIndex Is Nothing Then
-            For Each Index As Integer In SelectedIndex
-                If Index >= 0 And Index < StatisticsTable.Rows.Count Then Indices.Add(Index)
-            Next
-        End If
+        Dim Indices As ArrayList = LimitChecks.ValidIndices(SelectedIndex, StatisticsTable.Rows.Count)
         If Indices.Count = 0 Then
             MessageBox.Show("No results are selected, so there is nothing to check.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
