@@ -92,22 +92,14 @@ Module UPVRemote
   ''' One measurement; returns when it is complete.
   ''' </summary>
   Sub UPVStartSingle()
-    If Send("INIT") Then
-      Session.Write("*OPC?")
-      Session.Read()
-      ReadErrorQueue()
-    End If
+    Sweep("INIT")
   End Sub
 
   ''' <summary>
   ''' Restarts the generator's playback with one measurement; returns when it is complete.
   ''' </summary>
   Sub UPVStartRestart()
-    If Send("INIT:CONT RST") Then
-      Session.Write("*OPC?")
-      Session.Read()
-      ReadErrorQueue()
-    End If
+    Sweep("INIT:CONT RST")
   End Sub
 
   ''' <summary>
@@ -115,6 +107,17 @@ Module UPVRemote
   ''' </summary>
   Sub EndSweep()
     If Session IsNot Nothing Then Session.Write("ABOR")
+  End Sub
+
+  ''' <summary>
+  ''' Starts a sweep with Command and waits until the analyzer reports it complete.
+  ''' </summary>
+  Private Sub Sweep(ByVal Command As String)
+    If Send(Command) Then
+      Session.Write("*OPC?")
+      Session.Read()
+      ReadErrorQueue()
+    End If
   End Sub
 
   ''' <summary>
