@@ -24,7 +24,7 @@ Public Class DelayTabTests
         File.Delete(Path.Combine(WorkingDir, "setup.set"))
         File.Delete(Path.Combine(WorkingDir, "data.xml"))
         Main = Start()
-        ClipboardProfile = Analyzer("SYSTem:PROFile:CLIPboard?")
+        ClipboardProfile = SendToAnalyzer("SYSTem:PROFile:CLIPboard?")
         UI.Run(Sub()
                    Main.MobileInCalEnterButton1.PerformClick()
                    Main.DecoderCalEnterButton1.PerformClick()
@@ -45,7 +45,7 @@ Public Class DelayTabTests
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Discard(Main)
-        Analyzer("SYSTem:PROFile:CLIPboard " & ClipboardProfile)
+        SendToAnalyzer("SYSTem:PROFile:CLIPboard " & ClipboardProfile)
         File.Delete(Path.Combine(WorkingDir, "setup.set"))
         File.Delete(Path.Combine(WorkingDir, "data.xml"))
         Directory.Delete(Folder, True)
@@ -56,17 +56,6 @@ Public Class DelayTabTests
                                           D.ValueTextBox.Text = Millivolts.ToString()
                                           D.OK_Button.PerformClick()
                                       End Sub)
-    End Function
-
-    ''' <summary>Sends a command, or a query whose reply it returns, in a session of its own.</summary>
-    Private Shared Function Analyzer(ByVal Command As String) As String
-        Return UI.Run(Function()
-                          UPVRemote.InitiateUpx("localhost")
-                          Dim Reply As String = String.Empty
-                          If Command.EndsWith("?") Then Reply = UPVRemote.UPVQuery2(Command) Else UPVRemote.UPVCommand2(Command)
-                          UPVRemote.CloseUpx()
-                          Return Reply
-                      End Function)
     End Function
 
     Private Function InFolder(ByVal Name As String) As String

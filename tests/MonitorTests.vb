@@ -7,13 +7,8 @@ Imports SELDANOR.DRAROTIA.GA62_WithDelay
 Public Class MonitorTests
 
     Private Shared Function MonitorState() As String
-        Return UI.Run(Function()
-                          UPVRemote.InitiateUpx("localhost")
-                          Dim State As String = String.Join(",", {UPVRemote.UPVQuery2("SYSTem:MONitor:STATe?"), UPVRemote.UPVQuery2("SYSTem:MONitor:SOURce?"), _
-                                                                  UPVRemote.UPVQuery2("SYSTem:MONitor:HEADphones?"), UPVRemote.UPVQuery2("SYSTem:MONitor:GAIN?")})
-                          UPVRemote.CloseUpx()
-                          Return State
-                      End Function)
+        Return String.Join(",", {SendToAnalyzer("SYSTem:MONitor:STATe?"), SendToAnalyzer("SYSTem:MONitor:SOURce?"), _
+                                 SendToAnalyzer("SYSTem:MONitor:HEADphones?"), SendToAnalyzer("SYSTem:MONitor:GAIN?")})
     End Function
 
     Private Shared Function Enter(ByVal Millivolts As String) As Action(Of Form)

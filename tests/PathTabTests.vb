@@ -55,12 +55,6 @@ Public Class PathTabTests
                                       End Sub)
     End Function
 
-    Private Shared Function Query(ByVal Header As String) As String
-        UPVRemote.InitiateUpx("localhost")
-        Query = UPVRemote.UPVQuery2(Header)
-        UPVRemote.CloseUpx()
-    End Function
-
     Private Function WriteCcl(ByVal Name As String, ByVal ParamArray Lines() As String) As String
         WriteCcl = InFolder(Name)
         File.WriteAllLines(WriteCcl, Lines)
@@ -198,10 +192,10 @@ Public Class PathTabTests
         Press(Main.WavFileBrowseButton1, UI.Choose(Wav))
         UI.Run(Sub() Main.dBFSUpDown1.Value = -12)
         Press(Main.UplinkSetupLoadButton)
-        Assert.Equal("'" & Wav & "'", Query("MMEMory:LOAD:ARBitrary?"))
-        Assert.Equal(0.05 * 10 ^ (-12 / 20), Val(Query("SOURce:VOLTage:TOTal?")), 9)
-        Assert.Equal("'" & Filter & "'", Query("SENSe:UFILter9:FNAMe?"))
-        Assert.Equal("UFIL9", Query("SOURce:FILTer?"))
+        Assert.Equal("'" & Wav & "'", SendToAnalyzer("MMEMory:LOAD:ARBitrary?"))
+        Assert.Equal(0.05 * 10 ^ (-12 / 20), Val(SendToAnalyzer("SOURce:VOLTage:TOTal?")), 9)
+        Assert.Equal("'" & Filter & "'", SendToAnalyzer("SENSe:UFILter9:FNAMe?"))
+        Assert.Equal("UFIL9", SendToAnalyzer("SOURce:FILTer?"))
         Assert.Equal(5, Main.TabControl1.SelectedIndex)
     End Sub
 
@@ -219,10 +213,10 @@ Public Class PathTabTests
         Press(Main.DownlinkSetupBrowseButton, UI.Choose(Setup))
         Assert.Equal(Setup, Main.DownlinkSetupTextBox.Text)
         Assert.Equal(5, Main.TabControl1.SelectedIndex)
-        Assert.Equal("OFF", Query("INITiate:CONTinuous?"))
-        Assert.Equal("1", Query("OUTPut?"))
-        Assert.Equal("UFIL8", Query("INPut:FILTer?"))
-        Assert.Equal("'" & Filter & "'", Query("SENSe:UFILter8:FNAMe?"))
+        Assert.Equal("OFF", SendToAnalyzer("INITiate:CONTinuous?"))
+        Assert.Equal("1", SendToAnalyzer("OUTPut?"))
+        Assert.Equal("UFIL8", SendToAnalyzer("INPut:FILTer?"))
+        Assert.Equal("'" & Filter & "'", SendToAnalyzer("SENSe:UFILter8:FNAMe?"))
     End Sub
 
     <Fact>
@@ -238,10 +232,10 @@ Public Class PathTabTests
         Press(Main.PlayContRadioButton2)
         UI.Run(Sub() Main.NetworkLoopSetupTextBox.Text = Setup)
         Press(Main.NetworkLoopSetupLoadButton)
-        Assert.Equal(0.05 * 10 ^ (-6 / 20), Val(Query("SOURce:VOLTage:TOTal?")), 9)
-        Assert.Equal("1", Query("SOURce:PLAY:SCALepktofs?"))
-        Assert.Equal("TOCONT", Query("SOURce:PLAY:MODE?"))
-        Assert.Equal("'" & Filter & "'", Query("SENSe:UFILter8:FNAMe?"))
+        Assert.Equal(0.05 * 10 ^ (-6 / 20), Val(SendToAnalyzer("SOURce:VOLTage:TOTal?")), 9)
+        Assert.Equal("1", SendToAnalyzer("SOURce:PLAY:SCALepktofs?"))
+        Assert.Equal("TOCONT", SendToAnalyzer("SOURce:PLAY:MODE?"))
+        Assert.Equal("'" & Filter & "'", SendToAnalyzer("SENSe:UFILter8:FNAMe?"))
         Assert.Equal(Filter, Main.AnFiltTextBox2.Text)
         Assert.True(Main.PlayContRadioButton1.Checked And Main.PlayContRadioButton5.Checked)
     End Sub

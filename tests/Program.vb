@@ -22,4 +22,18 @@ Public Module Program
         UI.Run(Sub() Main.Dispose())
     End Sub
 
+    ''' <summary>
+    ''' Sends a command, or a query whose reply it returns, to the analyzer in a session of its own,
+    ''' on the UI thread.
+    ''' </summary>
+    Public Function SendToAnalyzer(ByVal Command As String) As String
+        Return UI.Run(Function()
+                          UPVRemote.InitiateUpx("localhost")
+                          Dim Reply As String = String.Empty
+                          If Command.EndsWith("?") Then Reply = UPVRemote.UPVQuery2(Command) Else UPVRemote.UPVCommand2(Command)
+                          UPVRemote.CloseUpx()
+                          Return Reply
+                      End Function)
+    End Function
+
 End Module

@@ -39,13 +39,8 @@ Public Class StartAndCloseTests
     End Sub
 
     Private Shared Function ClipboardProfile(Optional ByVal NewProfile As String = Nothing) As String
-        Return UI.Run(Function()
-                          UPVRemote.InitiateUpx("localhost")
-                          If NewProfile IsNot Nothing Then UPVRemote.UPVCommand2("SYSTem:PROFile:CLIPboard '" & NewProfile & "'")
-                          Dim Profile As String = UPVRemote.UPVQuery2("SYSTem:PROFile:CLIPboard?")
-                          UPVRemote.CloseUpx()
-                          Return Profile
-                      End Function)
+        If NewProfile IsNot Nothing Then SendToAnalyzer("SYSTem:PROFile:CLIPboard '" & NewProfile & "'")
+        Return SendToAnalyzer("SYSTem:PROFile:CLIPboard?")
     End Function
 
     <Fact>

@@ -55,13 +55,6 @@ Public Class TestControlTests
         Return String.Join(",", List)
     End Function
 
-    ''' <summary>Sends a command or a query to the analyzer in a session of its own.</summary>
-    Private Shared Function Send(ByVal Message As String) As String
-        UPVRemote.InitiateUpx("localhost")
-        If Message.EndsWith("?") Then Send = UPVRemote.UPVQuery2(Message) Else UPVRemote.UPVCommand2(Message)
-        UPVRemote.CloseUpx()
-    End Function
-
     Private Shared Function Table(ByVal Main As Form1, ByVal Name As String) As DataTable
         Return CType(Main.ResultsDataGrid.DataSource, TableCollection).Tables(Name)
     End Function
@@ -176,7 +169,7 @@ Public Class TestControlTests
         If Directory.Exists(Degraded) Then Directory.Delete(Degraded, True)
         Dim Main As Form1 = StartWith("Alpha", "Beta")
         Try
-            Send("MMEMory:LOAD:STATe '" & Path.Combine(WorkingDir, "SpeechAnalysis_AD.set") & "'")
+            SendToAnalyzer("MMEMory:LOAD:STATe '" & Path.Combine(WorkingDir, "SpeechAnalysis_AD.set") & "'")
             Dim Results As Integer = Table(Main, "Result").Rows.Count
             Dim Statistics As Integer = Table(Main, "Statistics").Rows.Count
             UI.Run(Sub()
@@ -209,7 +202,7 @@ Public Class TestControlTests
             UI.Run(Sub() Main.MenuItem14.PerformClick(), UI.Press("No"))
             Assert.Equal(Results + 2, Table(Main, "Result").Rows.Count)
         Finally
-            Send("*RST")
+            SendToAnalyzer("*RST")
             Discard(Main)
         End Try
     End Sub
@@ -244,10 +237,10 @@ Public Class TestControlTests
             UI.Run(Sub() Signals(Main)(1)("Select") = False)
             Dim Results As Integer = Table(Main, "Result").Rows.Count
             Dim Statistics As Integer = Table(Main, "Statistics").Rows.Count
-            Send("*RST")
+            SendToAnalyzer("*RST")
             UI.Run(Sub() Main.SelectedButton.PerformClick())
             ' The uplink setup was loaded with the typed mobile input value as the reference.
-            Assert.Equal(0.05, Val(Send("SOURce:VOLTage:REFerence?")), 6)
+            Assert.Equal(0.05, Val(SendToAnalyzer("SOURce:VOLTage:REFerence?")), 6)
             Dim Rows As List(Of DataRow) = NewRows(Main, "Statistics", Statistics)
             Assert.Equal({"Alpha", "Gamma", "2 signals average"}, Rows.Select(Function(r) CStr(r("Signal"))))
             For Each Row As DataRow In NewRows(Main, "Result", Results)
@@ -262,7 +255,7 @@ Public Class TestControlTests
             Assert.Equal({"Alpha", "Beta", "Gamma", "3 signals average"}, Rows.Select(Function(r) CStr(r("Signal"))))
             Assert.Equal(Rows(0)("SignalAverageIdentifier"), Rows(2)("SignalAverageIdentifier"))
         Finally
-            Send("*RST")
+            SendToAnalyzer("*RST")
             Discard(Main)
         End Try
     End Sub
@@ -271,7 +264,7 @@ Public Class TestControlTests
     Public Sub CancelInTheMeasuringWindowAbortsTheRun()
         Dim Main As Form1 = StartWith("Alpha", "Beta")
         Try
-            Send("MMEMory:LOAD:STATe '" & Path.Combine(WorkingDir, "SpeechAnalysis_AD.set") & "'")
+            SendToAnalyzer("MMEMory:LOAD:STATe '" & Path.Combine(WorkingDir, "SpeechAnalysis_AD.set") & "'")
             Dim Results As Integer = Table(Main, "Result").Rows.Count
             Dim Statistics As Integer = Table(Main, "Statistics").Rows.Count
             Dim Box As Measuring = Nothing
@@ -293,7 +286,7 @@ Public Class TestControlTests
             Assert.Equal(Statistics, Table(Main, "Statistics").Rows.Count)
             Assert.DoesNotContain(NewRows(Main, "Result", Results), Function(r) r("Signal") = "Beta")
         Finally
-            Send("*RST")
+            SendToAnalyzer("*RST")
             Discard(Main)
         End Try
     End Sub
