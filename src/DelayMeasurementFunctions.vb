@@ -1639,8 +1639,9 @@ Public Class DelayMeasurementFunctions
 
       SignalType = UPVQuery("SOUR:FUNC?")
       ' This first check hides the windows directly rather than calling EndMeasuring, so the flag
-      ' and the message stay as they are.
+      ' and the message stay as they are; Break tells the caller to end the run.
       If _BreakMeasurement Then
+        Break = True
         MeasureBox.Hide()
         ResultBox.Hide()
         Return False
@@ -1685,6 +1686,7 @@ Public Class DelayMeasurementFunctions
           MeasureBox.IterationText = "Iteration " & i.ToString
           Application.DoEvents()
           If _BreakMeasurement Then
+            Break = True
             MeasureBox.Hide()
             ResultBox.Hide()
             Return False

@@ -420,7 +420,7 @@ Partial Public Class Form1
                     If Loaded Then MessageBox.Show(UPVRemote.UPVErrorString, "UPV Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit For
                 End If
-                If Loaded And Not Success And DelayMeasurement.ErrorMessage = "Aborted" Then Exit For
+                If Break Or Loaded And Not Success And DelayMeasurement.ErrorMessage = "Aborted" Then Exit For
             End If
         Next
     End Sub
