@@ -2890,7 +2890,7 @@ Public Class CMUCalFunctions
         Row("Band") = NewStatisticsRows(0)("Band")
         Row("Direction") = NewStatisticsRows(0)("Direction")
         Row("Signal") = NewStatisticsRows.Length.ToString & " signals average"
-        Row("AverageIdentifier") = DateTime.Now.ToString()
+        Row("AverageIdentifier") = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss.fff")
 
         For i = 0 To NewStatisticsRows.Length - 1
           If AccToLength Then

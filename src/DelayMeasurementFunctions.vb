@@ -1504,7 +1504,7 @@ Public Class DelayMeasurementFunctions
                   End If
                   ' The name has second resolution and "hh" is the 12-hour clock. Curves saved
                   ' within the same second share a name, and the earlier file is deleted.
-                  CrossCorrFile = CurveDirectory & IO.Path.DirectorySeparatorChar & DateTime.Now.ToString("yyMMdd-hhmmss") & ".txt"
+                  CrossCorrFile = CurveDirectory & IO.Path.DirectorySeparatorChar & DateTime.Now.ToString("yyMMdd-HHmmss-fff") & ".txt"
 
                   NewRow("CrossCorrelationFile") = CrossCorrFile
                   If System.IO.File.Exists(CrossCorrFile) Then
@@ -1741,7 +1741,7 @@ Public Class DelayMeasurementFunctions
                   If Not System.IO.Directory.Exists(CurveDirectory) Then
                     System.IO.Directory.CreateDirectory(CurveDirectory)
                   End If
-                  CrossCorrFile = CurveDirectory & IO.Path.DirectorySeparatorChar & DateTime.Now.ToString("yyMMdd-hhmmss") & ".txt"
+                  CrossCorrFile = CurveDirectory & IO.Path.DirectorySeparatorChar & DateTime.Now.ToString("yyMMdd-HHmmss-fff") & ".txt"
 
                   NewRow("CrossCorrelationFile") = CrossCorrFile
                   If System.IO.File.Exists(CrossCorrFile) Then

@@ -88,7 +88,7 @@ Partial Public Class Form1
     Private Sub TestMarkedSignal()
         ' The current time is the identifier shared by this measurement's Result rows and its
         ' statistics row. ClearMarkedResult later uses it to find and delete them together.
-        Dim AverageIdentifier As String = DateTime.Now.ToString
+        Dim AverageIdentifier As String = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss.fff")
         Dim Break As Boolean = False
         Dim Direction As String
         Dim MeasuredRows As DataRow()
@@ -203,7 +203,7 @@ Partial Public Class Form1
                     ' An identifier is added only for rows whose Select cell (column 1) is true,
                     ' so unselected signals leave no gap in the array.
                     If AverageIdentifier Is Nothing Then ReDim AverageIdentifier(0) Else ReDim Preserve AverageIdentifier(AverageIdentifier.Length)
-                    AverageIdentifier(AverageIdentifier.Length - 1) = DateTime.Now.ToString
+                    AverageIdentifier(AverageIdentifier.Length - 1) = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss.fff")
                     ' The flag is combined with And, so a single failed signal stops the loop. The
                     ' overall statistics below are then skipped.
                     MeasurementSuccessful = MeasurementSuccessful And MeasureSignal(SignalRow, _
@@ -332,7 +332,7 @@ Partial Public Class Form1
                 ' A new identifier is made for every signal. It links that signal's Result rows to
                 ' its statistics row.
                 If AverageIdentifier Is Nothing Then ReDim AverageIdentifier(0) Else ReDim Preserve AverageIdentifier(AverageIdentifier.Length)
-                AverageIdentifier(AverageIdentifier.Length - 1) = DateTime.Now.ToString
+                AverageIdentifier(AverageIdentifier.Length - 1) = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss.fff")
                 'measure, store results and statistics in tables, recall data rows for this initial measurement
                 MeasurementSuccessful = MeasurementSuccessful And MeasureSignal(SignalRow, _
                                                                                 AverageIdentifier(AverageIdentifier.Length - 1), _

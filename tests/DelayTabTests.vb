@@ -138,6 +138,18 @@ Public Class DelayTabTests
     End Sub
 
     <Fact>
+    Public Sub StoredCurvesGetAFileEach()
+        UI.Run(Sub()
+                   Main.StoreCurvesCheckBox.Checked = True
+                   Main.CurvesFolderTextBox.Text = InFolder("Curves")
+               End Sub)
+        RunUplinkAndMobileLoop(2)
+        Dim Files As List(Of String) = Table("DelayResult").Rows.Cast(Of DataRow).Select(Function(R) CStr(R("CrossCorrelationFile"))).ToList()
+        Assert.Equal(4, Files.Distinct().Count())
+        Assert.Equal(Files.OrderBy(Function(F) F), Directory.GetFiles(InFolder("Curves")).OrderBy(Function(F) F))
+    End Sub
+
+    <Fact>
     Public Sub ExportSelectedWritesOnlyTheTickedSeries()
         RunUplinkAndMobileLoop(1)
         UI.Run(Sub() Table("DelayStatistics").Rows(0)("Select") = False)

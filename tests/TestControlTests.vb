@@ -261,6 +261,43 @@ Public Class TestControlTests
     End Sub
 
     <Fact>
+    Public Sub RunAllOverTwoPathsLinksEachStatisticsRowToItsOwnResults()
+        Dim Main As Form1 = StartWith("Alpha", "Beta")
+        Try
+            UI.Run(Sub() RunSettings(Main, 2))
+            TickUplink(Main)
+            UI.Run(Sub()
+                       Main.TabControl1.SelectedIndex = 3
+                       Main.EncoderCalEnterButton2.PerformClick()
+                   End Sub, UI.Fill(Of ValueEntry)(Sub(d)
+                                                       d.ValueTextBox.Text = "200"
+                                                       d.OK_Button.PerformClick()
+                                                   End Sub), UI.Answer(DialogResult.Cancel))
+            UI.Run(Sub()
+                       Main.MobileLoopSetupTextBox.Text = Path.Combine(WorkingDir, "SpeechAnalysis_AD.set")
+                       Main.TabControl1.SelectedIndex = 5
+                       Main.MobileLoopCheckBox.Checked = True
+                   End Sub)
+            Dim Statistics As Integer = Table(Main, "Statistics").Rows.Count
+            UI.Run(Sub() Main.AllButton.PerformClick())
+            Dim Rows As List(Of DataRow) = NewRows(Main, "Statistics", Statistics)
+            Assert.Equal({"Alpha", "Beta", "2 signals average", "Alpha", "Beta", "2 signals average"}, Rows.Select(Function(r) CStr(r("Signal"))))
+            For Each Row As DataRow In Rows
+                Dim Results() As DataRow = Row.GetChildRows("StatisticsResult")
+                If CStr(Row("Signal")).EndsWith("average") Then
+                    Assert.Empty(Results)
+                Else
+                    Assert.Equal(2, Results.Length)
+                    Assert.All(Results, Sub(r) Assert.Equal({Row("Signal"), Row("Direction")}, {r("Signal"), r("Direction")}))
+                End If
+            Next
+        Finally
+            SendToAnalyzer("*RST")
+            Discard(Main)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CancelInTheMeasuringWindowAbortsTheRun()
         Dim Main As Form1 = StartWith("Alpha", "Beta")
         Try
