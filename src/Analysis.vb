@@ -35,6 +35,7 @@ Public Class Analysis
         Me.Cursor = Cursors.WaitCursor
         UPVRemote.UPVCommand2("MMEMory:LOAD:STATe '" & _SetupFile & "'")
         UPVRemote.UPVCommand2("MMEMory:LOAD:ARBitrary '" & _FileName & "'")
+        UPVRemote.UPVCommand2("OUTPut ON")
         UPVRemote.UPVStartRestart()
         FunctionName = UPVRemote.UPVQuery2("SENSe:FUNCtion?")
         Me.FunctionTextBox.Text = FunctionName

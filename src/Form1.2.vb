@@ -121,9 +121,11 @@ Partial Public Class Form1
 		InitializeComponent()
 
 		' Mono's DataGrid fails to open the result rows of a statistics row that have a table style
-		' of their own (it lays the style out before it has rows), so there they show in the
-		' default columns.
+		' of their own (it lays the style out before it has rows), and it offers no relation of a
+		' table that has a style of its own, so the statistics rows could not be opened at all.
+		' There both show in the default columns.
 		If Type.GetType("Mono.Runtime") IsNot Nothing Then
+			ResultsDataGrid.TableStyles.Remove(DataGridTableStyle2)
 			ResultsDataGrid.TableStyles.Remove(DataGridTableStyle5)
 			DelayResultDataGrid.TableStyles.Remove(DataGridTableStyle1)
 		End If

@@ -518,7 +518,8 @@ Partial Public Class Form1
         Dim Grid As DataGrid = IIf(Quality, ResultsDataGrid, DelayResultDataGrid)
         Dim Statistics As DataTable = IIf(Quality, StatisticsList, DelayStatisticsList)
         Dim Relation As DataRelation = XMLData.Relations(IIf(Quality, "StatisticsResult", "DelayStatisticsDelayResult"))
-        ' The designer's styles: under Mono the grids keep only the statistics styles (Sub New).
+        ' The designer's styles: under Mono the results grid keeps none of them and the delay grid
+        ' only its statistics style (Sub New).
         Dim Style As DataGridTableStyle = IIf(Quality, DataGridTableStyle2, DataGridTableStyle4)
         Dim DetailStyle As DataGridTableStyle = IIf(Quality, DataGridTableStyle5, DataGridTableStyle1)
         Dim Left As Single = e.MarginBounds.Left
@@ -726,6 +727,16 @@ Partial Public Class Form1
         If Marked IsNot Nothing Then
             FT_Analysis(Marked("DegradedFile"), AnalysisSetupFile)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Play and Analyze act on a marked result row, so they are enabled while the grid shows the
+    ''' result rows of a statistics row. Mono's grid raises no Navigate event, but DataSourceChanged
+    ''' both ways.
+    ''' </summary>
+    Private Sub ResultsDataGrid_Navigate(ByVal sender As Object, ByVal e As EventArgs) Handles ResultsDataGrid.Navigate, ResultsDataGrid.DataSourceChanged
+        MenuItem27.Enabled = ResultsDataGrid.DataMember.EndsWith("StatisticsResult")
+        MenuItem45.Enabled = MenuItem27.Enabled
     End Sub
 
     ''' <summary>

@@ -5,8 +5,8 @@ Imports AnalyzerStandIn
 
 ''' <summary>
 ''' The Results tab's buttons and context-menu items on results of runs against the analyzer
-''' stand-in: export, clear, save and load, select all, the report header, and playing and
-''' analyzing the degraded signal of the marked result.
+''' stand-in: export, clear, save and load, select all, the report header, and playing the
+''' degraded signal of the marked result (TestControlTests analyzes one).
 ''' </summary>
 Public Class ResultsTabTests
     Implements IDisposable
@@ -203,25 +203,6 @@ Public Class ResultsTabTests
         File.Delete(Path.Combine(Folder, "Alpha_2.wav"))
         UI.Run(Sub() Main.MenuItem27.PerformClick(), UI.Press("OK"))
         Assert.Contains("No degraded file", UI.Seen.Single())
-    End Sub
-
-    <Fact>
-    Public Sub AnalyzingTheMarkedResultPlaysItsDegradedFileThroughTheAnalyzer()
-        Dim Analyzed As String = Nothing
-        Dim MOS As String = Nothing
-        Measure(Main, "Alpha", 2, Folder)
-        UI.Run(Sub()
-                   Main.ResultsDataGrid.NavigateTo(0, "StatisticsResult")
-                   Main.ResultsDataGrid.CurrentRowIndex = 1
-                   Main.MenuItem45.PerformClick()
-               End Sub, UI.Fill(Of Analysis)(Sub(Window)
-                                                 Analyzed = Window.FileTextBox.Text
-                                                 MOS = Window.MOSTextBox.Text
-                                                 Window.Close()
-                                             End Sub))
-        Assert.Equal(Path.Combine(Folder, "Alpha_2.wav"), Analyzed)
-        Assert.InRange(Val(MOS), 1.0, 5.0)
-        Assert.False(UPVRemote.UPVError, UPVRemote.UPVErrorString)
     End Sub
 
 End Class

@@ -297,6 +297,55 @@ Public Class TestControlTests
         End Try
     End Sub
 
+    ''' <summary>A left click at X, Y on the control, as the mouse gives it.</summary>
+    Private Shared Sub Click(ByVal Target As Control, ByVal X As Integer, ByVal Y As Integer)
+        Dim Args As New MouseEventArgs(MouseButtons.Left, 1, X, Y, 0)
+        For Each Name As String In {"OnMouseDown", "OnMouseUp"}
+            Target.GetType().GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {Args})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AStoredResultOpenedInTheResultsGridIsAnalyzedAsTheRunMeasuredIt()
+        Dim Main As Form1 = StartWith("Alpha")
+        Try
+            UI.Run(Sub() RunSettings(Main, 2))
+            TickUplink(Main)
+            ResultsTabTests.Empty(Main)
+            UI.Run(Sub()
+                       Main.StoreCheckBox.Checked = True
+                       Main.DegradedFolderTextBox.Text = Path.Combine(Folder, "Degraded")
+                       Main.ToResultsCheckBox.Checked = True
+                       Main.MarkedButton.PerformClick()
+                   End Sub, UI.Press("Yes"))
+            Dim Grid As DataGrid = Main.ResultsDataGrid
+            Dim Marked As DataRow = Nothing
+            ' The expander in the statistics row's header, then the relation's link below the row.
+            UI.Run(Sub()
+                       Dim Row As Rectangle = Grid.GetCellBounds(0, 0)
+                       Click(Grid, Row.X - 4, Row.Y + Row.Height \ 2)
+                       Click(Grid, Row.X + 8, Row.Bottom + 4)
+                       Grid.CurrentRowIndex = 1
+                       Marked = CType(Grid.BindingContext(Grid.DataSource, Grid.DataMember).Current, DataRowView).Row
+                   End Sub)
+            Assert.Equal("Alpha", Marked("Signal"))
+            Assert.True(Main.MenuItem27.Enabled And Main.MenuItem45.Enabled)
+            Dim MOS, Delay As String
+            UI.Run(Sub() Main.MenuItem45.PerformClick(), UI.Fill(Of Analysis)(Sub(Window)
+                                                                                    MOS = Window.MOSTextBox.Text
+                                                                                    Delay = Window.DelayTextBox.Text
+                                                                                    Window.Close()
+                                                                                End Sub))
+            Assert.InRange(Val(MOS), 4.0, 5.0)
+            Assert.InRange(Val(Delay), CDbl(Marked("AvgDelay")) - 3, CDbl(Marked("AvgDelay")) + 3)
+            UI.Run(Sub() Grid.NavigateBack())
+            Assert.False(Main.MenuItem27.Enabled Or Main.MenuItem45.Enabled)
+        Finally
+            SendToAnalyzer("*RST")
+            Discard(Main)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub CancelInTheMeasuringWindowAbortsTheRun()
         Dim Main As Form1 = StartWith("Alpha", "Beta")
