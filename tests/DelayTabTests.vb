@@ -120,19 +120,9 @@ Public Class DelayTabTests
     <Fact>
     Public Sub CancelDuringTheFirstPathEndsTheRun()
         SendToAnalyzer("*RST")
-        Dim Box As Measuring = Nothing
-        UI.Run(Sub()
-                   Dim Watch As New Timer With {.Interval = 1}
-                   AddHandler Watch.Tick, Sub()
-                                              For Each F As Form In Application.OpenForms
-                                                  If TypeOf F Is Measuring AndAlso F.Visible Then Box = F
-                                              Next
-                                              If Box IsNot Nothing Then Watch.Stop() : Box.BreakButton.PerformClick()
-                                          End Sub
-                   Watch.Start()
-               End Sub)
+        CancelMeasuring()
         RunUplinkAndMobileLoop(2)
-        Assert.NotNull(Box)
+        Assert.NotNull(Cancelled)
         Assert.EndsWith("Delay_Uplink.set'", SendToAnalyzer("MMEMory:LOAD:STATe?"))
         Assert.DoesNotContain(Rows(), Function(R) R.Contains("Mobile Loop"))
     End Sub

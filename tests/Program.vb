@@ -36,4 +36,25 @@ Public Module Program
                       End Function)
     End Function
 
+    ''' <summary>The Measuring window that CancelMeasuring cancelled.</summary>
+    Public Cancelled As Measuring
+
+    ''' <summary>
+    ''' Presses Cancel in the first Measuring window that shows from now on; a timer on the UI
+    ''' thread watches for it.
+    ''' </summary>
+    Public Sub CancelMeasuring()
+        Cancelled = Nothing
+        UI.Run(Sub()
+                   Dim Watch As New Timer With {.Interval = 1}
+                   AddHandler Watch.Tick, Sub()
+                                              For Each F As Form In Application.OpenForms
+                                                  If TypeOf F Is Measuring AndAlso F.Visible Then Cancelled = F
+                                              Next
+                                              If Cancelled IsNot Nothing Then Watch.Stop() : Cancelled.BreakButton.PerformClick()
+                                          End Sub
+                   Watch.Start()
+               End Sub)
+    End Sub
+
 End Module

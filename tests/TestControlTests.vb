@@ -353,21 +353,13 @@ Public Class TestControlTests
             SendToAnalyzer("MMEMory:LOAD:STATe '" & Path.Combine(WorkingDir, "SpeechAnalysis_AD.set") & "'")
             Dim Results As Integer = Table(Main, "Result").Rows.Count
             Dim Statistics As Integer = Table(Main, "Statistics").Rows.Count
-            Dim Box As Measuring = Nothing
+            CancelMeasuring()
             UI.Run(Sub()
                        RunSettings(Main, 5)
-                       Dim Watch As New Timer With {.Interval = 1}
-                       AddHandler Watch.Tick, Sub()
-                                                  For Each F As Form In Application.OpenForms
-                                                      If TypeOf F Is Measuring AndAlso F.Visible Then Box = F
-                                                  Next
-                                                  If Box IsNot Nothing Then Watch.Stop() : Box.BreakButton.PerformClick()
-                                              End Sub
-                       Watch.Start()
                        Main.AllButton.PerformClick()
                    End Sub, UI.Press("Yes"))
-            Assert.NotNull(Box)
-            Assert.False(Box.Visible)
+            Assert.NotNull(Cancelled)
+            Assert.False(Cancelled.Visible)
             ' Alpha is stopped before its statistics and Beta is not measured.
             Assert.Equal(Statistics, Table(Main, "Statistics").Rows.Count)
             Assert.DoesNotContain(NewRows(Main, "Result", Results), Function(r) r("Signal") = "Beta")
