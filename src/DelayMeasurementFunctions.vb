@@ -1502,8 +1502,8 @@ Public Class DelayMeasurementFunctions
                   If Not System.IO.Directory.Exists(CurveDirectory) Then
                     System.IO.Directory.CreateDirectory(CurveDirectory)
                   End If
-                  ' The name has second resolution and "hh" is the 12-hour clock. Curves saved
-                  ' within the same second share a name, and the earlier file is deleted.
+                  ' The name has millisecond resolution on the 24-hour clock, so every curve keeps
+                  ' a file of its own.
                   CrossCorrFile = CurveDirectory & IO.Path.DirectorySeparatorChar & DateTime.Now.ToString("yyMMdd-HHmmss-fff") & ".txt"
 
                   NewRow("CrossCorrelationFile") = CrossCorrFile
