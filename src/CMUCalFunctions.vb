@@ -80,7 +80,7 @@ Public Class CMUCalFunctions
 
     Do
       Application.DoEvents()
-    Loop Until Environment.TickCount - StartTick > DelayTime
+    Loop Until ((Environment.TickCount - StartTick) And &HFFFFFFFFL) > DelayTime
 
   End Sub
 
@@ -298,8 +298,15 @@ Public Class CMUCalFunctions
             If _BreakMeasurement Then EndMeasuring() : Exit Function
             AttFixed = Val(Value) = SweepStart(Channel)
             ' When the lowered range does not trigger the channel's event bits, normalization
-            ' continues. Otherwise the run ends with "level instable".
-            If Not AttFixed Then Continue While
+            ' continues from the level read at that range, with the gain step that was not applied
+            ' taken back. Otherwise the run ends with "level instable".
+            If Not AttFixed Then
+              Gain += DegLevel + 26
+              DegLevel2 = UPVQuery("SENSe:FUNCtion:POLQa:DEGLevel?")
+              If _BreakMeasurement Then EndMeasuring() : Exit Function
+              DegLevel = Val(DegLevel2)
+              Continue While
+            End If
 
             _ErrorMessage = "level instable"
           Else
@@ -573,7 +580,7 @@ Public Class CMUCalFunctions
 
     ResultBox.SecondaryResult = Val(Value).ToString("0.00 dB")
 
-    Value = UPVQuery("SENSe:FUNCtion:POLQa:AVGDelay?")
+    Value = UPVQuery("SENSe:FUNCtion:PESQ:AVGDelay?")
     If _BreakMeasurement Then EndMeasuring() : Exit Function
     ResultsRow("AvgDelay") = Val(Value)
 
@@ -581,9 +588,9 @@ Public Class CMUCalFunctions
     If _BreakMeasurement Then EndMeasuring() : Exit Function
     Value = Value.Substring(1, Value.Length - 2)
     If _BreakMeasurement Then EndMeasuring() : Exit Function
-    If File.Exists("") Then ResultsRow("DegradedFile") = Val(Value)
+    If File.Exists(Value) Then ResultsRow("DegradedFile") = Value
 
-    ResultBox.MainResult = Val(Value).ToString("0.00")
+    ResultBox.MainResult = CDbl(ResultsRow("MOS")).ToString("0.00")
 
     Location = MeasureBox.Location
     ResultBox.Location = New Point(Location.X - 46, Location.Y + MeasureBox.Height + 10)
@@ -769,6 +776,7 @@ Public Class CMUCalFunctions
         ErrorBox.CommandText = Command
         ErrorBox.MessageText = UPVRemote.UPVErrorString
         If ErrorBox.ShowDialog() = DialogResult.Abort Then _BreakMeasurement = True
+        ErrorBox.Dispose()
         ErrorBox = Nothing
       End If
     End If
@@ -791,6 +799,7 @@ Public Class CMUCalFunctions
         ErrorBox.CommandText = Command
         ErrorBox.MessageText = UPVRemote.UPVErrorString
         If ErrorBox.ShowDialog() = DialogResult.Abort Then _BreakMeasurement = True
+        ErrorBox.Dispose()
         ErrorBox = Nothing
       End If
     End If
@@ -904,7 +913,7 @@ Public Class CMUCalFunctions
         ' Despite its name, this flag is True when the ten readings have settled.
         DecVoltInstability = MaxDecVolt - MinDecVolt < 0.2
 
-      Loop Until (Environment.TickCount > startTickCount + 10000) Or DecVoltInstability
+      Loop Until (((CLng(Environment.TickCount) - startTickCount) And &HFFFFFFFFL) > 10000) Or DecVoltInstability
 
       ' A settled result still fails if the instrument reported an error.
       If DecVoltInstability And Not UPVRemote.UPVError Then
@@ -1012,9 +1021,9 @@ Public Class CMUCalFunctions
             ' Reset on every outer pass, so the ten-slot buffer is refilled after each generator
             ' change.
             jHelpChannelHWRepeat = True
+            startTickCount = Environment.TickCount
             Do
 
-              startTickCount = Environment.TickCount
               If jHelpChannelHWRepeat Then
                 ' jHelpChannelHWRepeat need to call only once per one EncoderCal call
                 For jHelpChannelHW = 0 To 9 ' I must fill 10 value of SignPow in SignPow()
@@ -1057,7 +1066,7 @@ Public Class CMUCalFunctions
               ' True means settled: the spread of the ten readings is below 0.2.
               EncVoltInstability = MaxEncVolt - MinEncVolt < 0.2
 
-            Loop Until (Environment.TickCount > startTickCount + 10000) Or EncVoltInstability
+            Loop Until (((CLng(Environment.TickCount) - startTickCount) And &HFFFFFFFFL) > 10000) Or EncVoltInstability
 
             ' Example: DecoderCalValue 0.1 targets -20 - 13 = -33. An average of -35 gives +2, so
             ' a generator level of -40 becomes -38 dBV.
@@ -1173,12 +1182,12 @@ Public Class CMUCalFunctions
             If _BreakMeasurement Then EndMeasuring() : Return NaN
 
             jHelpChannelHWRepeat = True
+            startTickCount = Environment.TickCount
             Do
 
-              startTickCount = Environment.TickCount
               If jHelpChannelHWRepeat Then
                 ' jHelpChannelHWRepeat need to call only once per one EncoderCal call
-                For jHelpChannelHW = 0 To 8 ' I must fill 10 value of SignPow in SignPow()
+                For jHelpChannelHW = 0 To 9 ' I must fill 10 value of SignPow in SignPow()
                   UPVRemote.UPVStartSingle()
                   If _BreakMeasurement Then EndMeasuring() : Return NaN
                   Value = UPVQuery("SENS:DATA2?")
@@ -1213,7 +1222,7 @@ Public Class CMUCalFunctions
               SignPowAv /= 10
               EncVoltInstability = MaxEncVolt - MinEncVolt < 0.2
 
-            Loop Until (Environment.TickCount > startTickCount + 10000) Or EncVoltInstability
+            Loop Until (((CLng(Environment.TickCount) - startTickCount) And &HFFFFFFFFL) > 10000) Or EncVoltInstability
 
             SignPowDelta = 20 * Math.Log10(DecoderCalValue) - 13 - SignPowAv
             IntendedEncoderOutCalValue += SignPowDelta
@@ -2676,15 +2685,15 @@ Public Class CMUCalFunctions
     ' it off.
     UPVCommand("*CLS")
 
-    ' PkToFS: 1 = true, -1 = false, 0 = don't change value
+    ' PkToFS: 1 = true, 0 = false, -1 = don't change value
     If PkToFS = -1 Then
-      ' false
+      ' don't change value
       SetGeneratorSignal(SignalFile, RelLevel)
     ElseIf PkToFS = 1 Then
       ' true
       SetGeneratorSignal(SignalFile, RelLevel, True)
     Else
-      ' don't change value
+      ' false
       SetGeneratorSignal(SignalFile, RelLevel, False)
     End If
 
@@ -2759,7 +2768,7 @@ Public Class CMUCalFunctions
         Application.DoEvents()
         Return False
       End If
-      GetResults(Row)
+      If Not GetResults(Row) Then Break = True : MeasureBox.Hide() : Return False
 
       If Row("DegLevel") < MinimumDegradedLevel Then
         ProcessErrorMessage(String.Empty, "Degraded level below minimum", "Check connections and re-try!")

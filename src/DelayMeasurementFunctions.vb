@@ -125,7 +125,7 @@ Public Class DelayMeasurementFunctions
 
     Do
       Application.DoEvents()
-    Loop While Environment.TickCount - dDelayTime <= DelayTime
+    Loop While ((Environment.TickCount - dDelayTime) And &HFFFFFFFFL) <= DelayTime
   End Sub
 
   ''' <summary>
@@ -138,7 +138,7 @@ Public Class DelayMeasurementFunctions
     Do
       System.Threading.Thread.Sleep(50)
       Application.DoEvents()
-    Loop While Environment.TickCount - StartTicks <= DelayTime
+    Loop While ((Environment.TickCount - StartTicks) And &HFFFFFFFFL) <= DelayTime
   End Sub
 
   ''' <summary>
@@ -384,6 +384,7 @@ Public Class DelayMeasurementFunctions
         If ErrorBox.ShowDialog() = DialogResult.Abort Then
           _BreakMeasurement = True
         End If
+        ErrorBox.Dispose()
         ErrorBox = Nothing
       End If
     End If
@@ -408,6 +409,7 @@ Public Class DelayMeasurementFunctions
         If ErrorBox.ShowDialog() = DialogResult.Abort Then
           _BreakMeasurement = True
         End If
+        ErrorBox.Dispose()
         ErrorBox = Nothing
       End If
     End If
@@ -1079,15 +1081,15 @@ Public Class DelayMeasurementFunctions
 
       ' Bin size that thins the correlation to roughly 300 display points. For example, 16384
       ' points give Round(54.61 - 0.5) = 54. With 300 points or fewer this is 0; the next division
-      ' then gives infinity, CInt throws, and the method returns False.
+      ' then throws, and the method returns False.
       Maximum = CInt(Math.Round((BrokenXArray.Length / 300) - 0.5))
 
-      ' Math.Round rounds exact halves to even. For example, 16384 / 54 gives CInt 303, then
-      ' Round(302.5) = 302, so the arrays hold 303 elements.
-      ReDim YValues(CInt(Math.Round(CInt(PointCount / Maximum) - 0.5)))
+      ' Whole bins only, so no bin reads past the end of n. For example, 16384 \ 54 gives 303
+      ' elements.
+      ReDim YValues(PointCount \ Maximum - 1)
       ReDim XValues(YValues.Length - 1)
 
-      For i = 0 To YValues.Length - 3
+      For i = 0 To YValues.Length - 2
         YValues(i) = -1.0E+20
         For j = 1 To Maximum - 1
           X = Math.Abs(n(Maximum * i + j))
@@ -1101,10 +1103,10 @@ Public Class DelayMeasurementFunctions
 
       ' Samples past the last full bin are peak-held into the final element, whose X is placed at
       ' that bin's centre in ms.
-      If n.Length > Maximum * (YValues.Length - 3) + Maximum Then
+      If n.Length > Maximum * (YValues.Length - 2) + Maximum Then
         XValues(YValues.Length - 1) = Maximum * (YValues.Length - 0.5) * _SpeedFactor / 48
-        YValues(YValues.Length - 1) = Math.Abs(n(Maximum * (YValues.Length - 2)))
-        For j = Maximum * (YValues.Length - 2) + 1 To n.Length - 1
+        YValues(YValues.Length - 1) = Math.Abs(n(Maximum * (YValues.Length - 1)))
+        For j = Maximum * (YValues.Length - 1) + 1 To n.Length - 1
           X = Math.Abs(n(j))
           If X > YValues(YValues.Length - 1) Then
             YValues(YValues.Length - 1) = X
@@ -1326,7 +1328,7 @@ Public Class DelayMeasurementFunctions
       If i < MaximumCurve.XArray.Length - 1 Then
         SN = 10.0
         For j = i + 1 To MaximumCurve.XArray.Length - 1
-          If MaximumCurve.YArray(j) > MinDelay Then
+          If MaximumCurve.XArray(j) > MinDelay Then
             SN = MaximumCurve.YArray(i) / MaximumCurve.YArray(j)
           End If
         Next

@@ -161,6 +161,8 @@ Public Class FastCorrelator
 #Region "Compute"
 
     Public Sub Update(ByVal Sample1 As Single, ByVal Sample2 As Single)
+        ' Bidirectional: index _BorderIndex - i pairs Sample1 with the Sample2 taken i updates
+        ' earlier, and _BorderIndex + i pairs Sample2 with the Sample1 taken i updates earlier.
         If (_Bidirectional) Then 'Computing left moving wavefront
             _Sample1History(_LatestSample1) = Sample1
             _Sample2History(_LatestSample1) = Sample2
@@ -168,12 +170,12 @@ Public Class FastCorrelator
             Dim i As Integer
             For i = 0 To _BorderIndex
                 If (_BufferLevel >= i + 1) Then
-                    _CrossCorrelation(_BorderIndex - i) += Sample1 * _Sample2History(_LatestSample1 - i - 1)
+                    _CrossCorrelation(_BorderIndex - i) += Sample1 * _Sample2History(_LatestSample1 - i)
                     _Divider(_BorderIndex - i) += 1
                 End If
             Next
-            For i = _BorderIndex + 1 To _ResultLength - 1
-                If (_BufferLevel >= i) Then
+            For i = 1 To _ResultLength - 1 - _BorderIndex
+                If (_BufferLevel >= i + 1) Then
                     _CrossCorrelation(_BorderIndex + i) += Sample2 * _Sample1History(_LatestSample1 - i)
                     _Divider(_BorderIndex + i) += 1
                 End If
@@ -209,12 +211,12 @@ Public Class FastCorrelator
             Dim i As Integer
             For i = 0 To _BorderIndex
                 If (_BufferLevel >= i + 1) And (_Divider(_BorderIndex - i) < _CalculationLength) Then
-                    _CrossCorrelation(_BorderIndex - i) += Sample1 * _Sample2History(_LatestSample1 - i - 1)
+                    _CrossCorrelation(_BorderIndex - i) += Sample1 * _Sample2History(_LatestSample1 - i)
                     _Divider(_BorderIndex - i) += 1
                 End If
             Next
-            For i = _BorderIndex + 1 To _ResultLength - 1
-                If (_BufferLevel >= i) And (_Divider(_BorderIndex + i) < _CalculationLength) Then
+            For i = 1 To _ResultLength - 1 - _BorderIndex
+                If (_BufferLevel >= i + 1) And (_Divider(_BorderIndex + i) < _CalculationLength) Then
                     _CrossCorrelation(_BorderIndex + i) += Sample2 * _Sample1History(_LatestSample1 - i)
                     _Divider(_BorderIndex + i) += 1
                 End If
@@ -256,12 +258,12 @@ Public Class FastCorrelator
                 _BufferLevel += 1
                 For i = 0 To _BorderIndex
                     If (_BufferLevel >= i + 1) And (_Divider(_BorderIndex - i) < _CalculationLength) Then
-                        _CrossCorrelation(_BorderIndex - i) += Sample1(j) * _Sample2History(_LatestSample1 - i - 1)
+                        _CrossCorrelation(_BorderIndex - i) += Sample1(j) * _Sample2History(_LatestSample1 - i)
                         _Divider(_BorderIndex - i) += 1
                     End If
                 Next
-                For i = _BorderIndex + 1 To _ResultLength - 1
-                    If (_BufferLevel >= i) And (_Divider(_BorderIndex - i) < _CalculationLength) Then
+                For i = 1 To _ResultLength - 1 - _BorderIndex
+                    If (_BufferLevel >= i + 1) And (_Divider(_BorderIndex + i) < _CalculationLength) Then
                         _CrossCorrelation(_BorderIndex + i) += Sample2(j) * _Sample1History(_LatestSample1 - i)
                         _Divider(_BorderIndex + i) += 1
                     End If
@@ -306,12 +308,12 @@ Public Class FastCorrelator
                 _BufferLevel += 1
                 For i = 0 To _BorderIndex
                     If (_BufferLevel >= i + 1) And (_Divider(_BorderIndex - i) < _CalculationLength) Then
-                        _CrossCorrelation(_BorderIndex - i) += Sample1(j) * _Sample2History(_LatestSample1 - i - 1)
+                        _CrossCorrelation(_BorderIndex - i) += Sample1(j) * _Sample2History(_LatestSample1 - i)
                         _Divider(_BorderIndex - i) += 1
                     End If
                 Next
-                For i = _BorderIndex + 1 To _ResultLength - 1
-                    If (_BufferLevel >= i) And (_Divider(_BorderIndex + i) < _CalculationLength) Then
+                For i = 1 To _ResultLength - 1 - _BorderIndex
+                    If (_BufferLevel >= i + 1) And (_Divider(_BorderIndex + i) < _CalculationLength) Then
                         _CrossCorrelation(_BorderIndex + i) += Sample2(j) * _Sample1History(_LatestSample1 - i)
                         _Divider(_BorderIndex + i) += 1
                     End If

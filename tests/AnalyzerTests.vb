@@ -1,4 +1,5 @@
 Imports SELDANOR.DRAROTIA.GA62_WithDelay
+Imports System.Linq
 Imports AnalyzerStandIn
 
 ''' <summary>
@@ -82,10 +83,23 @@ Public Class AnalyzerTests
         Assert.Equal(Measurement.PolqaBest, CDbl(Statistics("MOSAverage")), 6)
         Assert.Equal(Uplink()(2) / 48, CDbl(Statistics("DelayAverage")), 6)
         Assert.Equal("A1", Results.Rows(1)("AverageIdentifier"))
+
+        ' Played 40 dB lower, the gain needed lies above 30 dB: the input range is lowered instead,
+        ' and normalization goes on from the level read at the lowered range.
+        UI.Run(Sub()
+                   Dim Calib As New CMUCalFunctions
+                   Calib.ResultTable = Results
+                   UPVRemote.InitiateUpx("localhost")
+                   Assert.True(Calib.RunMultipleOnSingle(Signal, -50, 1, 1, False, False, "", "A2", 0, Results, Direction, NewRows, False), Calib.ErrorMessage)
+                   UPVRemote.CloseUpx()
+               End Sub)
+        Assert.InRange(CDbl(NewRows(0)("DegLevel")), -27.0, -25.0)
+        Assert.Equal(Measurement.PolqaBest, CDbl(NewRows(0)("MOS")), 6)
     End Sub
 
     <Fact>
     Public Sub RunMultipleMeasuresThePathDelayLessTheSubtractValue()
+        Dim Curves As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Dim Data As New TableCollection
         Dim NewRows() As DataRow = Nothing
         UI.Run(Sub()
@@ -96,7 +110,7 @@ Public Class AnalyzerTests
                    Delay.LoadSetup(2, Measurement.MobileInFullScale, Measurement.DecoderFullScale, Path.Combine(Files, "Delay_Uplink.set"), _
                                    Path.Combine(Files, "CSS_32k_48kHz.wav"), -10, "", "", True)
                    UPVRemote.UPVCommand2("SENS7:TRIG:TRCL 1.35 S")
-                   Assert.True(Delay.RunMultiple("Uplink", 8, 2.0, 20, 5, 2, "", "D1", Data.Tables("DelayResult"), NewRows, False), Delay.ErrorMessage)
+                   Assert.True(Delay.RunMultiple("Uplink", 8, 2.0, 20, 5, 2, Curves, "D1", Data.Tables("DelayResult"), NewRows, False), Delay.ErrorMessage)
                    Delay.Statistics("Uplink", 0, 0, "D1", Data.Tables("DelayResult"), Data.Tables("DelayStatistics"), NewRows)
                End Sub)
         Assert.False(UPVRemote.UPVError, UPVRemote.UPVErrorString)
@@ -106,6 +120,11 @@ Public Class AnalyzerTests
         Dim Statistics As DataRow = Data.Tables("DelayStatistics").Rows(0)
         Assert.Equal(Expected, CDbl(Statistics("DelayAverage")), 6)
         Assert.Equal("CSS_32k_48kHz.wav", Statistics("Signal"))
+        ' Every display point of the stored curve is written: its lag rises from point to point.
+        Dim Lags() As Double = File.ReadAllLines(CStr(NewRows(0)("CrossCorrelationFile"))).Select(Function(Line) Val(Line)).ToArray()
+        Assert.True(Lags.Length > 250)
+        Assert.All(Enumerable.Range(1, Lags.Length - 1), Sub(i) Assert.True(Lags(i) > Lags(i - 1), i.ToString()))
+        Directory.Delete(Curves, True)
     End Sub
 
     <Fact>

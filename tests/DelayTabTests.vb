@@ -16,7 +16,8 @@ Public Class DelayTabTests
     ''' <summary>
     ''' Starts the program without saved settings, enters the calibration values of the uplink and
     ''' the mobile loop (mobile input, decoder, encoder; each save dialog cancelled) and chooses
-    ''' CSS 32k with speed factor 10, which keeps the correlation quick.
+    ''' CSS 32k with speed factor 10, which keeps the correlation quick. At that factor the mobile
+    ''' loop's S/N is just under 2, so the minimum S/N is 1.5.
     ''' </summary>
     Public Sub New()
         If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
@@ -33,6 +34,7 @@ Public Class DelayTabTests
                    Main.TabControl1.SelectedIndex = 7
                    Main.DelaySignalComboBox.SelectedIndex = 0
                    Main.SpeedFactorUpDown.Value = 10
+                   Main.MinSNUpDown.Value = 1.5D
                End Sub,
                Enter(1000 * Measurement.MobileInFullScale), UI.Press("Cancel"),
                Enter(1000 * Measurement.DecoderFullScale), UI.Press("Cancel"),
@@ -97,6 +99,13 @@ Public Class DelayTabTests
                End Sub)
         Assert.Equal((Measurement.UplinkDelay / 48.0).ToString("0.000"), Main.DelayResultTextBox.Text)
         Assert.NotNull(Main.CrossCorrPictureBox.Image)
+        ' The S/N compares the peak with the next one beyond the ignored 20 ms, about 2.3 for the
+        ' stand-in's noise signal.
+        UI.Run(Sub()
+                   Main.MinSNUpDown.Value = 3
+                   Main.UplinkDelayButton.PerformClick()
+               End Sub, UI.Press("OK"))
+        Assert.Contains("S/N in delay measurement below specified minimum.", UI.Seen(0))
     End Sub
 
     <Fact>

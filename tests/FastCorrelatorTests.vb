@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports SELDANOR.DRAROTIA.GA62_WithDelay
 
 ''' <summary>
@@ -55,6 +56,25 @@ Public Class FastCorrelatorTests
         Correlator.BlockUpdate(A, B)
         Assert.Equal(Lag, Correlator.Delay)
         Assert.Throws(Of Exception)(Sub() Correlator.BlockUpdate(A, New Single(9) {}))
+    End Sub
+
+    <Fact>
+    Public Sub EveryBidirectionalUpdateFindsALagOnEitherSideOfTheBorder()
+        Dim A() As Single = Noise(2000)
+        Dim B() As Single = Delayed(A, Lag)
+        ' 100 lags put the border, lag 0, at index 50: B lagging A lies above it, A lagging B below.
+        For Each Pair As Single()() In {New Single()() {A, B}, New Single()() {B, A}}
+            Dim Correlators() As FastCorrelator = Enumerable.Range(0, 4).Select(Function(k) New FastCorrelator(100, 2000, True, 512)).ToArray()
+            For i As Integer = 0 To A.Length - 1
+                Correlators(0).Update(Pair(0)(i), Pair(1)(i))
+                Correlators(1).LengthUpdate(Pair(0)(i), Pair(1)(i))
+            Next
+            Correlators(2).BlockUpdate(Pair(0), Pair(1))
+            Correlators(3).LengthBlockUpdate(Pair(0), Pair(1), 1)
+            For Each Correlator As FastCorrelator In Correlators
+                Assert.Equal(If(Pair(0) Is A, 50 + Lag, 50 - Lag), Correlator.Delay)
+            Next
+        Next
     End Sub
 
 End Class
