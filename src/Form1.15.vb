@@ -35,27 +35,27 @@ Partial Public Class Form1
 
             PrintLine(2, DecoderCalFileTextBox1.Text)
             If Not Double.IsNaN(DecoderCalValue) Then
-                PrintLine(2, DecoderCalValue.ToString)
+                PrintLine(2, DecoderCalValue.ToString(Globalization.CultureInfo.InvariantCulture))
             Else
                 PrintLine(2, "")
             End If
 
             PrintLine(2, EncoderCalFileTextBox1.Text)
             If Not Double.IsNaN(EncoderCalValue) Then
-                PrintLine(2, EncoderCalValue.ToString)
+                PrintLine(2, EncoderCalValue.ToString(Globalization.CultureInfo.InvariantCulture))
             Else
                 PrintLine(2, "")
             End If
 
             PrintLine(2, MobileInCalFileTextBox1.Text)
             If Not Double.IsNaN(MobileInCalValue) Then
-                PrintLine(2, MobileInCalValue.ToString)
+                PrintLine(2, MobileInCalValue.ToString(Globalization.CultureInfo.InvariantCulture))
             Else
                 PrintLine(2, "")
             End If
             PrintLine(2, MobileOutCalFileTextBox1.Text)
             If Not Double.IsNaN(MobileOutCalValue) Then
-                PrintLine(2, MobileOutCalValue.ToString)
+                PrintLine(2, MobileOutCalValue.ToString(Globalization.CultureInfo.InvariantCulture))
             Else
                 PrintLine(2, "")
             End If
@@ -70,8 +70,8 @@ Partial Public Class Form1
 
             PrintLine(2, WavFileTextBox1.Text)
 
-            ' Decimal values use the current culture's decimal separator.
-            PrintLine(2, dBFSUpDown1.Value.ToString)
+            ' Decimal values are written with a point, the separator that Val reads back.
+            PrintLine(2, dBFSUpDown1.Value.ToString(Globalization.CultureInfo.InvariantCulture))
 
             If MinimizeCheckBox.Checked = True Then
 
@@ -298,7 +298,7 @@ Partial Public Class Form1
             PrintLine(2, CalibDir)
             PrintLine(2, ExportDir)
 
-            PrintLine(2, NetLevelNumericUpDown.Value.ToString)
+            PrintLine(2, NetLevelNumericUpDown.Value.ToString(Globalization.CultureInfo.InvariantCulture))
             ' Exactly one line from four choices. "4" is written whenever none of the first three
             ' buttons is checked.
             If CSRadioButton1.Checked = True Then
@@ -362,7 +362,7 @@ Partial Public Class Form1
             End If
 
             PrintLine(2, DelaySignalComboBox.SelectedIndex.ToString)
-            PrintLine(2, DelaydBFSUpDown.Value.ToString)
+            PrintLine(2, DelaydBFSUpDown.Value.ToString(Globalization.CultureInfo.InvariantCulture))
 
             If DelayFSCheckBox.Checked = True Then
 
@@ -378,10 +378,10 @@ Partial Public Class Form1
             ' files.
             PrintLine(2, SpecialSpeedFactor(0).ToString)
             PrintLine(2, SpecialSpeedFactor(1).ToString)
-            PrintLine(2, ULSubtractUpDown.Value.ToString)
-            PrintLine(2, DLSubtractUpDown.Value.ToString)
-            PrintLine(2, NLSubtractUpDown.Value.ToString)
-            PrintLine(2, MLSubtractUpDown.Value.ToString)
+            PrintLine(2, ULSubtractUpDown.Value.ToString(Globalization.CultureInfo.InvariantCulture))
+            PrintLine(2, DLSubtractUpDown.Value.ToString(Globalization.CultureInfo.InvariantCulture))
+            PrintLine(2, NLSubtractUpDown.Value.ToString(Globalization.CultureInfo.InvariantCulture))
+            PrintLine(2, MLSubtractUpDown.Value.ToString(Globalization.CultureInfo.InvariantCulture))
 
             PrintLine(2, DelayRepetitionUpDown.Value.ToString)
             PrintLine(2, DelayIgnoreHighestUpDown.Value.ToString)
@@ -522,7 +522,7 @@ Partial Public Class Form1
             End If
 
             PrintLine(2, LengthUpDown.Value.ToString)
-            PrintLine(2, MinSNUpDown.Value.ToString)
+            PrintLine(2, MinSNUpDown.Value.ToString(Globalization.CultureInfo.InvariantCulture))
             PrintLine(2, RetriesUpDown.Value.ToString)
 
             PrintLine(2, MOSLimitFile)
@@ -540,7 +540,7 @@ Partial Public Class Form1
             End If
 
             PrintLine(2, PreconditionSignalTextBox.Text)
-            PrintLine(2, PreconditiondBFSNumericUpDown.Value.ToString)
+            PrintLine(2, PreconditiondBFSNumericUpDown.Value.ToString(Globalization.CultureInfo.InvariantCulture))
 
 
             ' Closed before the XML write, so the setup text is complete on disk even if writing
@@ -586,8 +586,8 @@ Partial Public Class Form1
             PrintLine(4, CalType)
             ' Writes up to six decimals with no leading zero: 12.3456789 gives "12.345679", 0.5
             ' gives ".5", -0.25 gives "-.25" and 0 gives an empty line. The decimal separator
-            ' follows the current culture.
-            PrintLine(4, CalValue.ToString("#.######"))
+            ' is a point in every culture, as LoadCalFile's Val reads it.
+            PrintLine(4, CalValue.ToString("#.######", Globalization.CultureInfo.InvariantCulture))
 
             FileClose(4)
 
@@ -619,7 +619,7 @@ Partial Public Class Form1
             PrintLine(4, "UPV_1GA50_CAL")
 
             PrintLine(4, CalType)
-            PrintLine(4, CalValue.ToString("#.######"))
+            PrintLine(4, CalValue.ToString("#.######", Globalization.CultureInfo.InvariantCulture))
 
             ' An empty path, or Nothing (VB string comparison treats it as empty), writes no line
             ' at all rather than a blank one. This keeps the file at three lines.

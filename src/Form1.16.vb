@@ -21,7 +21,7 @@ Partial Public Class Form1
             PrintLine(4, "I/O Curve")
             PrintLine(4, "X,Y")
             For I = 0 To XValues.Length - 1
-                PrintLine(4, XValues(I).ToString("0.###") + "," + YValues(I).ToString("0.###"))
+                PrintLine(4, XValues(I).ToString("0.###", Globalization.CultureInfo.InvariantCulture) + "," + YValues(I).ToString("0.###", Globalization.CultureInfo.InvariantCulture))
             Next I
             FileClose(4)
         Catch ex As Exception
@@ -75,6 +75,7 @@ Partial Public Class Form1
                 FileClose(4)
             End If
         Catch ex As Exception
+            FileClose(4)
             MessageBox.Show("Error while reading version file.", "Input and Output Calibration for PESQ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
@@ -95,6 +96,7 @@ Partial Public Class Form1
 
             FileClose(4)
         Catch ex As Exception
+            FileClose(4)
             MessageBox.Show("Error while writing version file.", "Input and Output Calibration for PESQ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
@@ -315,7 +317,7 @@ Partial Public Class Form1
         StartTime = Environment.TickCount
         Do
             Application.DoEvents()
-        Loop While Environment.TickCount - StartTime <= DelayTime
+        Loop While ((Environment.TickCount - StartTime) And &HFFFFFFFFL) <= DelayTime
     End Sub
     Private Sub DecoderCalBrowse()
         Dim FilterFile As String

@@ -811,10 +811,30 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
-    ''' Dialog version of LoadMobileLoopSetup. The start decision comes from StartCheckBox.
-    ''' Cancelling leaves the text box and SetupDir unchanged.
+    ''' Dialog version of LoadMobileLoopSetup, with the same checks of the calibration values. The
+    ''' start decision comes from StartCheckBox. Cancelling leaves the text box and SetupDir
+    ''' unchanged.
     ''' </summary>
     Private Sub BrowseMobileLoopSetup()
+        Dim ok As Boolean = True
+
+        'Check if all calibration values are available 
+        If Not (EncoderCalValue < NaN) Then
+            MessageBox.Show("Encoder calibration value missing." & ControlChars.CrLf & _
+                " Perform encoder calibration or mobile loop in/out calibration first" & ControlChars.CrLf & _
+                "or load encoder calibration value!", _
+                "Load Setup for Mobile Loop", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            ok = False
+        End If
+
+        If Not (DecoderCalValue < NaN) Then
+            MessageBox.Show("Decoder calibration value missing." & ControlChars.CrLf & _
+               " Perform decoder calibration or mobile loop in/out calibration first" & ControlChars.CrLf & _
+               "or load decoder calibration value!", _
+               "Load Setup for Mobile Loop", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            ok = False
+        End If
+        If Not ok Then Exit Sub
 
         With OpenFileDialog1
             'Set file name

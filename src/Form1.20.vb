@@ -292,6 +292,7 @@ Partial Public Class Form1
             End If
             MessageBox.Show(Instructions, CaptionText, MessageBoxButtons.OK)
         Catch ex As Exception
+            FileClose(4)
             Exit Sub
         End Try
     End Sub

@@ -199,7 +199,7 @@ Partial Public Class Form1
                 ' DoEvents keeps the form responsive between signals, because the whole loop runs
                 ' on the UI thread.
                 System.Windows.Forms.Application.DoEvents()
-                If SignalDataGrid(SignalRow, 1) Then
+                If Not IsDBNull(SignalDataGrid(SignalRow, 1)) AndAlso SignalDataGrid(SignalRow, 1) Then
                     ' An identifier is added only for rows whose Select cell (column 1) is true,
                     ' so unselected signals leave no gap in the array.
                     If AverageIdentifier Is Nothing Then ReDim AverageIdentifier(0) Else ReDim Preserve AverageIdentifier(AverageIdentifier.Length)

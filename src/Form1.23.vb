@@ -80,7 +80,7 @@ Partial Public Class Form1
                         ' columns.
                         For jLoop = 2 To StatisticsList.Columns.Count - 2
                             inString = inString & dividerChar & _
-                                       StatisticsList.Rows(iLoop).Item(jLoop).ToString
+                                       Quoted(StatisticsList.Rows(iLoop).Item(jLoop).ToString, dividerChar)
                         Next
 
                         PrintLine(1, inString)
@@ -119,7 +119,7 @@ Partial Public Class Form1
                         ' header therefore matches a 23-column table.
                         For jLoop = 1 To ResultsList.Columns.Count - 2
                             inString = inString & dividerChar & _
-                                       ResultsList.Rows(iLoop).Item(jLoop).ToString
+                                       Quoted(ResultsList.Rows(iLoop).Item(jLoop).ToString, dividerChar)
                         Next
 
                         PrintLine(1, inString)
@@ -144,6 +144,15 @@ Partial Public Class Form1
         End Try
 
     End Sub 'ExportResults
+
+    ''' <summary>
+    ''' A field that holds the divider or a quote is put in quotes, its quotes doubled, so that
+    ''' "a,b" stays one field of a comma-separated line.
+    ''' </summary>
+    Private Shared Function Quoted(ByVal Field As String, ByVal Divider As Char) As String
+        If Field.IndexOf(Divider) < 0 And Field.IndexOf(""""c) < 0 Then Return Field
+        Return """" & Field.Replace("""", """""") & """"
+    End Function
 
     ''' <summary>
     ''' Same layout as ExportResults, but only statistics rows whose Select column is True are
@@ -200,7 +209,7 @@ Partial Public Class Form1
                             inString = StatisticsList.Rows(iLoop).Item(0).ToString
                             For jLoop = 2 To StatisticsList.Columns.Count - 2
                                 inString = inString & dividerChar & _
-                                           StatisticsList.Rows(iLoop).Item(jLoop).ToString
+                                           Quoted(StatisticsList.Rows(iLoop).Item(jLoop).ToString, dividerChar)
                             Next
 
                             PrintLine(1, inString)
@@ -246,7 +255,7 @@ Partial Public Class Form1
                                 ' result block of ExportResults.
                                 For jLoop = 1 To ResultsList.Columns.Count - 2
                                     inString = inString & dividerChar & _
-                                               resultLine.Item(jLoop).ToString
+                                               Quoted(resultLine.Item(jLoop).ToString, dividerChar)
                                 Next
 
                                 PrintLine(1, inString)
@@ -330,7 +339,7 @@ Partial Public Class Form1
                         ' 15-column table.
                         For jLoop = 2 To DelayStatisticsList.Columns.Count - 1
                             inString = inString & dividerChar & _
-                                       DelayStatisticsList.Rows(iLoop).Item(jLoop).ToString
+                                       Quoted(DelayStatisticsList.Rows(iLoop).Item(jLoop).ToString, dividerChar)
                         Next
 
                         PrintLine(1, inString)
@@ -358,7 +367,7 @@ Partial Public Class Form1
                         ' Every column is written, so the 12-name header needs exactly 12 columns.
                         For jLoop = 1 To DelayResultsList.Columns.Count - 1
                             inString = inString & dividerChar & _
-                                       DelayResultsList.Rows(iLoop).Item(jLoop).ToString
+                                       Quoted(DelayResultsList.Rows(iLoop).Item(jLoop).ToString, dividerChar)
                         Next
 
                         PrintLine(1, inString)
@@ -441,7 +450,7 @@ Partial Public Class Form1
                             inString = DelayStatisticsList.Rows(iLoop).Item(0).ToString
                             For jLoop = 2 To DelayStatisticsList.Columns.Count - 1
                                 inString = inString & dividerChar & _
-                                           DelayStatisticsList.Rows(iLoop).Item(jLoop).ToString
+                                           Quoted(DelayStatisticsList.Rows(iLoop).Item(jLoop).ToString, dividerChar)
                             Next
 
                             PrintLine(1, inString)
@@ -473,7 +482,7 @@ Partial Public Class Form1
                                 inString = resultLine.Item(0).ToString
                                 For jLoop = 1 To DelayResultsList.Columns.Count - 1
                                     inString = inString & dividerChar & _
-                                               resultLine.Item(jLoop).ToString
+                                               Quoted(resultLine.Item(jLoop).ToString, dividerChar)
                                 Next
 
                                 PrintLine(1, inString)

@@ -316,8 +316,8 @@ Partial Public Class Form1
                 ElseIf Directory.Exists(IO.Path.GetDirectoryName(GetType(Form1).Assembly.Location)) Then
                     Dir = IO.Path.GetDirectoryName(GetType(Form1).Assembly.Location)
                 Else
-                    Dir = String.Empty
                     MessageBox.Show("Program files directory not found." & vbCrLf & "'" & Dir & "'", Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    Dir = String.Empty
                 End If
             End If
         Catch Ex As Exception

@@ -191,6 +191,7 @@ Partial Public Class Form1
                 TestObject.Serial = .Serial
             End If
         End With
+        Editor.Dispose()
     End Sub
 
     Private Sub RetriesUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RetriesUpDown.ValueChanged

@@ -486,7 +486,7 @@ Partial Public Class Form1
         '
         'DataGridTextBoxColumn37
         '
-        Me.DataGridTextBoxColumn37.Format = "hh:mm:ss"
+        Me.DataGridTextBoxColumn37.Format = "HH:mm:ss"
         Me.DataGridTextBoxColumn37.FormatInfo = Nothing
         Me.DataGridTextBoxColumn37.HeaderText = "First Test @"
         Me.DataGridTextBoxColumn37.MappingName = "StartTime"
@@ -495,7 +495,7 @@ Partial Public Class Form1
         '
         'DataGridTextBoxColumn38
         '
-        Me.DataGridTextBoxColumn38.Format = "hh:mm:ss"
+        Me.DataGridTextBoxColumn38.Format = "HH:mm:ss"
         Me.DataGridTextBoxColumn38.FormatInfo = Nothing
         Me.DataGridTextBoxColumn38.HeaderText = "Last Test @"
         Me.DataGridTextBoxColumn38.MappingName = "EndTime"
@@ -598,7 +598,7 @@ Partial Public Class Form1
         '
         'DataGridTextBoxColumn46
         '
-        Me.DataGridTextBoxColumn46.Format = "hh:mm:ss"
+        Me.DataGridTextBoxColumn46.Format = "HH:mm:ss"
         Me.DataGridTextBoxColumn46.FormatInfo = Nothing
         Me.DataGridTextBoxColumn46.HeaderText = "Test Time"
         Me.DataGridTextBoxColumn46.MappingName = "Time"

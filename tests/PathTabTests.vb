@@ -14,6 +14,9 @@ Public Class PathTabTests
     Private ReadOnly Setup As String = Path.Combine(Folder, "speech.set")
     Private ReadOnly Wav As String = Path.Combine(WorkingDir, "CSS_32k_48kHz.wav")
     Private ReadOnly Main As Form1
+    ' A culture that writes decimals with a comma; Press clicks under it when it is set.
+    Private Shared ReadOnly Comma As New Globalization.CultureInfo("de-DE")
+    Private PressCulture As Globalization.CultureInfo
 
     Public Sub New()
         If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
@@ -36,6 +39,8 @@ Public Class PathTabTests
     ''' <summary>Shows the tab of the control, as a user does, and clicks it.</summary>
     Private Sub Press(ByVal Item As Control, ByVal ParamArray Answers() As Action(Of Form))
         UI.Run(Sub()
+                   ' The culture set here lasts for this call only.
+                   If PressCulture IsNot Nothing Then Threading.Thread.CurrentThread.CurrentCulture = PressCulture
                    Dim Page As Control = Item.Parent
                    While Page IsNot Nothing AndAlso Not TypeOf Page Is TabPage
                        Page = Page.Parent
@@ -138,22 +143,28 @@ Public Class PathTabTests
     <Fact>
     Public Sub UplinkInOutSpeechCalGivesTheMobileInputAndDecoderValuesAndTheCurve()
         Dim Curve As String = InFolder("curve.csv")
+        ' Under a culture that writes decimals with a comma: the files keep the point.
+        PressCulture = Comma
         Press(Main.UplinkIOSpeechCalButton, UI.Press("OK"), UI.Press("OK"), UI.Press("OK"), UI.Press("OK"), _
               UI.Choose(InFolder("mobile_in.ccl")), UI.Choose(InFolder("decoder.ccl")), UI.Choose(Curve))
         ' The sweep's 3 dB for a sine's crest lands on a wav played at its peak: the mobile input
         ' comes out at √2 times its full scale.
-        Assert.InRange(Val(Main.MobileInCalValueTextBox1.Text), 1410 * Measurement.MobileInFullScale, 1415 * Measurement.MobileInFullScale)
-        Assert.Equal(Val(Main.MobileInCalValueTextBox1.Text), 1000 * Val(File.ReadAllLines(InFolder("mobile_in.ccl"))(2)), 2)
-        Assert.Equal(Val(Main.DecoderCalValueTextBox3.Text), 1000 * Val(File.ReadAllLines(InFolder("decoder.ccl"))(2)), 2)
+        Dim Shown As Func(Of TextBox, Double) = Function(Box) Double.Parse(Box.Text.Replace(" mV", ""), Comma)
+        Assert.InRange(Shown(Main.MobileInCalValueTextBox1), 1410 * Measurement.MobileInFullScale, 1415 * Measurement.MobileInFullScale)
+        Assert.Equal(Shown(Main.MobileInCalValueTextBox1), 1000 * Val(File.ReadAllLines(InFolder("mobile_in.ccl"))(2)), 2)
+        Assert.Equal(Shown(Main.DecoderCalValueTextBox3), 1000 * Val(File.ReadAllLines(InFolder("decoder.ccl"))(2)), 2)
         Dim Points() As String = File.ReadAllLines(Curve)
         Assert.Equal({"I/O Curve", "X,Y"}, Points.Take(2))
         Assert.Equal(33, Points.Length)
         Assert.StartsWith("-50,", Points(2))
+        Assert.All(Points.Skip(2), Sub(Point) Assert.Equal(2, Point.Split(","c).Length))
     End Sub
 
     <Fact>
     Public Sub EnteredValueIsSavedAsCcl()
         Dim Ccl As String = InFolder("typed.ccl")
+        ' The file keeps the decimal point under a culture that writes a comma.
+        PressCulture = Comma
         Press(Main.MobileOutCalEnterButton1, Enter("250"), UI.Choose(Ccl))
         Assert.Equal({"UPV_1GA50_CAL", "mobile_out", ".25"}, File.ReadAllLines(Ccl))
         Assert.Equal("250 mV", Main.MobileOutCalValueTextBox2.Text)
@@ -242,9 +253,11 @@ Public Class PathTabTests
 
     <Fact>
     Public Sub MobileLoopLoadSetupNamesMissingValuesAndAMissingSetupFile()
-        Press(Main.MobileLoopSetupLoadButton, UI.Press("OK"), UI.Press("OK"))
-        Assert.StartsWith("Load Setup for Mobile Loop: Encoder calibration value missing.", UI.Seen(0))
-        Assert.StartsWith("Load Setup for Mobile Loop: Decoder calibration value missing.", UI.Seen(1))
+        For Each Load As Button In {Main.MobileLoopSetupLoadButton, Main.MobileLoopBrowseButton}
+            Press(Load, UI.Press("OK"), UI.Press("OK"))
+            Assert.StartsWith("Load Setup for Mobile Loop: Encoder calibration value missing.", UI.Seen(0))
+            Assert.StartsWith("Load Setup for Mobile Loop: Decoder calibration value missing.", UI.Seen(1))
+        Next
         Press(Main.EncoderCalEnterButton2, Enter("200"), UI.Press("Cancel"))
         Press(Main.DecoderCalEnterButton3, Enter("500"), UI.Press("Cancel"))
         UI.Run(Sub() Main.MobileLoopSetupTextBox.Text = InFolder("gone.set"))

@@ -86,6 +86,25 @@ Public Class ResultsTabTests
     End Sub
 
     <Fact>
+    Public Sub ExportAsCommaSeparatedQuotesAFieldThatHoldsAComma()
+        Measure(Main, "Alpha, Bravo", 1)
+        UI.Run(Sub()
+                   Main.SaveFileDialog1.FilterIndex = 2
+                   Main.ExportButton.PerformClick()
+               End Sub, UI.Choose(Path.Combine(Folder, "all.csv")))
+        Dim Lines As New List(Of String())
+        Using Parser As New FileIO.TextFieldParser(Path.Combine(Folder, "all.csv"))
+            Parser.SetDelimiters(",")
+            While Not Parser.EndOfData
+                Lines.Add(Parser.ReadFields())
+            End While
+        End Using
+        ' The header and the row of each table have the same fields.
+        Assert.Equal({Lines(1).Length, Lines(4).Length}, {Lines(2).Length, Lines(5).Length})
+        Assert.Equal({"Alpha, Bravo", "Alpha, Bravo"}, {Lines(2)(4), Lines(5)(4)})
+    End Sub
+
+    <Fact>
     Public Sub ExportSelectedWritesTheHeadersAndTheTickedRows()
         Measure(Main, "Alpha", 2)
         Measure(Main, "Bravo", 1)
@@ -115,11 +134,12 @@ Public Class ResultsTabTests
 
     <Fact>
     Public Sub ClearSelectedRemovesTheTickedRowsAndTheirResults()
+        ' Identifiers that sort against the table order: the view's order is not the table's.
+        Measure(Main, "Charlie", 1)
         Measure(Main, "Alpha", 2)
         Measure(Main, "Bravo", 1)
-        Measure(Main, "Charlie", 1)
         UI.Run(Sub()
-                   Statistics(Main).Rows(0)("Select") = False
+                   Statistics(Main).Rows(1)("Select") = False
                    Main.MenuItem7.PerformClick()
                End Sub)
         Assert.Equal({"Alpha"}, Signals("Statistics"))

@@ -36,6 +36,14 @@ Public Class StartAndCloseTests
         Discard(Main)
         Assert.Equal(Shipped, File.ReadAllText(Setup))
         Assert.Equal("1.3.5", File.ReadAllLines(VersionFile)(1))
+
+        ' A stamp cut short is reported; the update then writes a whole one.
+        File.WriteAllLines(VersionFile, {"UPV_1GA62_VER"})
+        Main = Start(UI.Press("OK"), UI.Press("Yes"))
+        Assert.Contains("Error while reading version file.", UI.Seen(0))
+        Assert.Contains("Do you want to update", UI.Seen(1))
+        Discard(Main)
+        Assert.Equal("1.3.5", File.ReadAllLines(VersionFile)(1))
     End Sub
 
     Private Shared Function ClipboardProfile(Optional ByVal NewProfile As String = Nothing) As String
@@ -51,13 +59,22 @@ Public Class StartAndCloseTests
         Assert.NotEqual(Profile, ClipboardProfile(Path.Combine(WorkingDir, "SmallHardcopy.gpf")))
         UI.Run(Sub()
                    Main.RepetitionNumericUpDown.Value = 7
+                   Main.dBFSUpDown1.Value = -12.5D
                    CType(Main.SignalDataGrid.DataSource, DataView).Table.Rows.Add(1, True, "speech", 2.5, -6.0, DBNull.Value, WorkingDir)
-                   Main.CloseButton.PerformClick()
+                   ' Saved under a culture that writes decimals with a comma.
+                   Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                   Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                   Try
+                       Main.CloseButton.PerformClick()
+                   Finally
+                       Threading.Thread.CurrentThread.CurrentCulture = Culture
+                   End Try
                End Sub)
         Assert.Equal(Profile, ClipboardProfile())
         Assert.True(File.Exists(Path.Combine(WorkingDir, "data.xml")))
         Main = Start()
         Assert.Equal(7D, Main.RepetitionNumericUpDown.Value)
+        Assert.Equal(-12.5D, Main.dBFSUpDown1.Value)
         Assert.Equal("", Main.DecoderCalValueTextBox1.Text)
         Assert.Equal("speech", CType(Main.SignalDataGrid.DataSource, DataView)(0)("Name"))
         Discard(Main)

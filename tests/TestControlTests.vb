@@ -234,7 +234,8 @@ Public Class TestControlTests
         Try
             UI.Run(Sub() RunSettings(Main, 1))
             TickUplink(Main)
-            UI.Run(Sub() Signals(Main)(1)("Select") = False)
+            ' A Select cell left empty (the grid's third click) counts as not selected.
+            UI.Run(Sub() Signals(Main)(1)("Select") = DBNull.Value)
             Dim Results As Integer = Table(Main, "Result").Rows.Count
             Dim Statistics As Integer = Table(Main, "Statistics").Rows.Count
             SendToAnalyzer("*RST")
