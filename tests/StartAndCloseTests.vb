@@ -61,14 +61,10 @@ Public Class StartAndCloseTests
                    Main.RepetitionNumericUpDown.Value = 7
                    Main.dBFSUpDown1.Value = -12.5D
                    CType(Main.SignalDataGrid.DataSource, DataView).Table.Rows.Add(1, True, "speech", 2.5, -6.0, DBNull.Value, WorkingDir)
-                   ' Saved under a culture that writes decimals with a comma.
-                   Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                   ' Saved under a culture that writes decimals with a comma; as in PathTabTests.Press,
+                   ' the culture set here lasts for this call only.
                    Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-                   Try
-                       Main.CloseButton.PerformClick()
-                   Finally
-                       Threading.Thread.CurrentThread.CurrentCulture = Culture
-                   End Try
+                   Main.CloseButton.PerformClick()
                End Sub)
         Assert.Equal(Profile, ClipboardProfile())
         Assert.True(File.Exists(Path.Combine(WorkingDir, "data.xml")))
