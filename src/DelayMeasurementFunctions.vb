@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Upx
 Imports SELDANOR.DRAROTIA.GA62_WithDelay.TableCollection
 
 Public Class DelayMeasurementFunctions

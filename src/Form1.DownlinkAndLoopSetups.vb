@@ -4,8 +4,6 @@ Imports System.IO
 Imports System.IO.Ports
 Imports System.Reflection
 Imports Microsoft.Win32
-Imports SELDANOR.DRAROTIA.GA62_WithDelay.Calibration
-Imports SELDANOR.DRAROTIA.GA62_WithDelay.DelayMeasurement
 #End Region
 
 Partial Public Class Form1

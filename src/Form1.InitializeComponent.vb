@@ -3,7 +3,6 @@ Option Strict Off
 #End Region
 
 #Region " Imports statements "
-Imports Upvapi
 Imports System.IO
 Imports System.Xml.XPath
 Imports System.Xml.Serialization

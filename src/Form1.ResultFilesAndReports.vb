@@ -3,8 +3,6 @@ Imports System.Drawing.Printing
 Imports System.Windows.Forms.DialogResult
 Imports System.Math
 Imports System.Media
-Imports SELDANOR.UnitTest
-Imports UpvFramework
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

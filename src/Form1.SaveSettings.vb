@@ -1,9 +1,4 @@
 Imports System.IO
-Imports ToGa50
-Imports SELDANOR.Upv.Sys.FileManagement
-Imports SELDANOR.Upv.Sys
-
-Imports SELDANOR.Upv.Tools
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

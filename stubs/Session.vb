@@ -1,4 +1,4 @@
-' Stand-in for the audio analyzer and its remote-control driver (where the imported upxlib driver
+' Stand-in for the audio analyzer and its remote-control driver (where the upxlib driver
 ' and the instrument would be). It is not the real thing: a plain model that the program's UPVRemote
 ' module talks to here.
 
