@@ -655,11 +655,11 @@ Public Class CMUCalFunctions
   End Function
 
   ''' <summary>
-  ''' Despite the name, this bubble sort leaves the values in ascending order: {3, 1, 2} becomes {1,
+  ''' This bubble sort leaves the values in ascending order: {3, 1, 2} becomes {1,
   ''' 2, 3}. SingleSignalStatistics relies on that order, reading the minimum at index 0 and the
   ''' maximum at the last index.
   ''' </summary>
-  Private Sub SortDescending(ByRef Values() As Double)
+  Private Sub SortAscending(ByRef Values() As Double)
 
     Dim i, j As Integer
     Dim zw As Double
@@ -721,11 +721,9 @@ Public Class CMUCalFunctions
         Value = StrArr(1)
       End If
       StrArr = Value.Split("."c)
-      Version = CInt(1000000.0 * Val(StrArr(0)) _
+      Return CInt(1000000.0 * Val(StrArr(0)) _
                       + 1000.0 * Val(StrArr(1)) _
                       + Val(StrArr(2)))
-
-      Return Version
 
     Catch ex As Exception
 
@@ -854,7 +852,7 @@ Public Class CMUCalFunctions
     Dim DecVolt(0 To 9) As Double
     Dim DecVoltAv As Double
     Dim MaxDecVolt, MinDecVolt As Double
-    Dim DecVoltInstability As Boolean = False
+    Dim DecVoltStable As Boolean = False
     Dim startTickCount As Integer
     Dim DecVoltInstabe As Boolean = False
 
@@ -910,13 +908,13 @@ Public Class CMUCalFunctions
         Next j
         DecVoltAv /= 10
 
-        ' Despite its name, this flag is True when the ten readings have settled.
-        DecVoltInstability = MaxDecVolt - MinDecVolt < 0.2
+        ' This flag is True when the ten readings have settled.
+        DecVoltStable = MaxDecVolt - MinDecVolt < 0.2
 
-      Loop Until (((CLng(Environment.TickCount) - startTickCount) And &HFFFFFFFFL) > 10000) Or DecVoltInstability
+      Loop Until (((CLng(Environment.TickCount) - startTickCount) And &HFFFFFFFFL) > 10000) Or DecVoltStable
 
       ' A settled result still fails if the instrument reported an error.
-      If DecVoltInstability And Not UPVRemote.UPVError Then
+      If DecVoltStable And Not UPVRemote.UPVError Then
 
         ' Set value for decoder output calibration
         Cdcv = (3 + DecVoltAv) / 20
@@ -957,7 +955,7 @@ Public Class CMUCalFunctions
     Dim i, jHelpChannelHW As Integer
     Dim SignPow, SignPowDelta, SignPowAv As Double
     Dim MaxEncVolt, MinEncVolt As Double
-    Dim EncVoltInstability As Boolean = False
+    Dim EncVoltStable As Boolean = False
     Dim IntendedEncoderOutCalValue, DesiredEncoderOutCalValue As Double
     Dim CompleteEncVolt(0 To 9) As Double
     Dim CompleteSignPow(0 To 9) As Double
@@ -1064,25 +1062,25 @@ Public Class CMUCalFunctions
               SignPowAv /= 10
 
               ' True means settled: the spread of the ten readings is below 0.2.
-              EncVoltInstability = MaxEncVolt - MinEncVolt < 0.2
+              EncVoltStable = MaxEncVolt - MinEncVolt < 0.2
 
-            Loop Until (((CLng(Environment.TickCount) - startTickCount) And &HFFFFFFFFL) > 10000) Or EncVoltInstability
+            Loop Until (((CLng(Environment.TickCount) - startTickCount) And &HFFFFFFFFL) > 10000) Or EncVoltStable
 
             ' Example: DecoderCalValue 0.1 targets -20 - 13 = -33. An average of -35 gives +2, so
             ' a generator level of -40 becomes -38 dBV.
             SignPowDelta = 20 * Math.Log10(DecoderCalValue) - 13 - SignPowAv
             IntendedEncoderOutCalValue += SignPowDelta
 
-          Loop Until (Math.Abs(SignPowDelta) < 0.2) Or Not EncVoltInstability
+          Loop Until (Math.Abs(SignPowDelta) < 0.2) Or Not EncVoltStable
 
-          If EncVoltInstability Then
+          If EncVoltStable Then
             ' This uses the level after the last correction. Example: -33 dBV gives 10^(-20/20) =
             ' 0.1.
             Cenc = (IntendedEncoderOutCalValue + 13) / 20
             Cenc = 10 ^ Cenc
 
           Else
-            ' if EncVoltInstability = False then nothing is set to Cenc
+            ' if EncVoltStable = False then nothing is set to Cenc
             Cenc = NaN
             ProcessErrorMessage("Encoder Calibration", _
                                 "Encoder loopback voltage instable.", _
@@ -1129,7 +1127,7 @@ Public Class CMUCalFunctions
     Dim i, jHelpChannelHW As Integer
     Dim SignPow, SignPowDelta, SignPowAv As Double
     Dim MaxEncVolt, MinEncVolt As Double
-    Dim EncVoltInstability As Boolean = False
+    Dim EncVoltStable As Boolean = False
     Dim IntendedEncoderOutCalValue, DesiredEncoderOutCalValue As Double
     Dim CompleteSignPow(0 To 9) As Double
     Dim jHelpChannelHWRepeat As Boolean
@@ -1220,21 +1218,21 @@ Public Class CMUCalFunctions
                 SignPowAv += CompleteSignPow(i)
               Next i
               SignPowAv /= 10
-              EncVoltInstability = MaxEncVolt - MinEncVolt < 0.2
+              EncVoltStable = MaxEncVolt - MinEncVolt < 0.2
 
-            Loop Until (((CLng(Environment.TickCount) - startTickCount) And &HFFFFFFFFL) > 10000) Or EncVoltInstability
+            Loop Until (((CLng(Environment.TickCount) - startTickCount) And &HFFFFFFFFL) > 10000) Or EncVoltStable
 
             SignPowDelta = 20 * Math.Log10(DecoderCalValue) - 13 - SignPowAv
             IntendedEncoderOutCalValue += SignPowDelta
 
-          Loop Until (Math.Abs(SignPowDelta) < 0.2) Or Not EncVoltInstability
+          Loop Until (Math.Abs(SignPowDelta) < 0.2) Or Not EncVoltStable
 
-          If EncVoltInstability Then
+          If EncVoltStable Then
             Cenc = (IntendedEncoderOutCalValue + 13) / 20
             Cenc = 10 ^ Cenc
 
           Else
-            ' if EncVoltInstability = False then nothing is set to Cenc
+            ' if EncVoltStable = False then nothing is set to Cenc
 
             Cenc = NaN
             ProcessErrorMessage("Encoder Calibration", _
@@ -1474,7 +1472,7 @@ Public Class CMUCalFunctions
     Dim TargetSignalLevel As Double
     ' The divisor is 10^1.2985 ≈ 19.9, so a DecoderCalValue of 0.1 targets about 0.005 V. This is
     ' a voltage despite the name. ReducedLevel raises the exponent by 0.35, which is 7 dB lower.
-    Dim RefSignaldBV As Double = DecoderCalValue / (10 ^ 1.107 * 10 ^ 0.1915)
+    Dim RefSignalVoltage As Double = DecoderCalValue / (10 ^ 1.107 * 10 ^ 0.1915)
     Dim AttenuationStep As Double = 20 * Math.Log10(Attenuation)
 
     MobileInputSpeechCal = NaN
@@ -1484,9 +1482,9 @@ Public Class CMUCalFunctions
       _ErrorMessage = String.Empty
       _BreakMeasurement = False
       If ReducedLevel Then
-        RefSignaldBV = DecoderCalValue / (10 ^ 1.457 * 10 ^ 0.1915)
+        RefSignalVoltage = DecoderCalValue / (10 ^ 1.457 * 10 ^ 0.1915)
       End If
-      TargetSignalLevel = 20 * Math.Log10(RefSignaldBV)
+      TargetSignalLevel = 20 * Math.Log10(RefSignalVoltage)
 
       MeasureBox.InfoText = "signal rms"
       MeasureBox.Show()
@@ -1635,7 +1633,7 @@ Public Class CMUCalFunctions
         AttStep = AttenuationStep
 
         Application.DoEvents()
-      Loop Until SignalLevel1 / RefSignaldBV > 0.9 And SignalLevel1 / RefSignaldBV < 1.1 And NumOfCorrStep > 1 _
+      Loop Until SignalLevel1 / RefSignalVoltage > 0.9 And SignalLevel1 / RefSignalVoltage < 1.1 And NumOfCorrStep > 1 _
                         Or NumOfCorrStep > 10 Or Attenuation >= 10 Or _BreakMeasurement
 
       ' Here six or more steps count as failure even if the target was reached. The NetworkLevel
@@ -1693,18 +1691,18 @@ Public Class CMUCalFunctions
     Dim NumOfCorrStep As Byte = 0
     Dim AVoltage, SignalLevel, SignalLevel2, SignalLevel1 As Double
     Dim TargetSignalLevel As Double
-    Dim refSignaldBV As Double
+    Dim refSignalVoltage As Double
     Dim AttenuationStep As Double = 20 * Math.Log10(Attenuation)
 
     MobileInputSpeechCal = NaN
     ' Example: NetworkLevel 6.14 divides only by 10^0.1915 ≈ 1.554, so 0.1 targets about 0.0644 V.
-    refSignaldBV = DecoderCalValue / (10 ^ ((6.14 - NetworkLevel) / 20) * 10 ^ 0.1915)
+    refSignalVoltage = DecoderCalValue / (10 ^ ((6.14 - NetworkLevel) / 20) * 10 ^ 0.1915)
 
     Try
 
       _ErrorMessage = String.Empty
       _BreakMeasurement = False
-      TargetSignalLevel = 20 * Math.Log10(refSignaldBV)
+      TargetSignalLevel = 20 * Math.Log10(refSignalVoltage)
       MeasureBox.InfoText = "signal rms"
       MeasureBox.Show()
       Application.DoEvents()
@@ -1843,7 +1841,7 @@ Public Class CMUCalFunctions
         AttStep = AttenuationStep
 
         Application.DoEvents()
-      Loop Until SignalLevel1 / refSignaldBV > 0.9 And SignalLevel1 / refSignaldBV < 1.1 And NumOfCorrStep > 1 _
+      Loop Until SignalLevel1 / refSignalVoltage > 0.9 And SignalLevel1 / refSignalVoltage < 1.1 And NumOfCorrStep > 1 _
                       Or NumOfCorrStep > 10 Or Attenuation >= 10 Or _BreakMeasurement
 
       'for NetworkLevel >= 6 sufficient maximum is numOfCorrStep > 10. 
@@ -2830,8 +2828,8 @@ Public Class CMUCalFunctions
         DelayValues(j) = CType(NewRows(j)("AvgDelay"), Double)
       Next j
 
-      SortDescending(MOSValues)
-      SortDescending(DelayValues)
+      SortAscending(MOSValues)
+      SortAscending(DelayValues)
 
       Row = CType(StatisticsTable.NewRow, TableCollection.StatisticsRow)
 

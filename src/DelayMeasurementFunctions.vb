@@ -119,12 +119,12 @@ Public Class DelayMeasurementFunctions
   ''' Busy wait in ms that keeps pumping window messages so break events still arrive.
   ''' </summary>
   Private Sub Delay(ByVal DelayTime As Long)
-    Dim dDelayTime As Long
-    dDelayTime = Environment.TickCount
+    Dim StartTicks As Long
+    StartTicks = Environment.TickCount
 
     Do
       Application.DoEvents()
-    Loop While ((Environment.TickCount - dDelayTime) And &HFFFFFFFFL) <= DelayTime
+    Loop While ((Environment.TickCount - StartTicks) And &HFFFFFFFFL) <= DelayTime
   End Sub
 
   ''' <summary>
@@ -264,7 +264,7 @@ Public Class DelayMeasurementFunctions
     Dim j As Integer
     Dim SmoothedValues(Values.Length - 1) As Single
     Dim n As Single
-    Dim nrv As Single
+    Dim Sum As Single
     Dim IndexStart As Short
     Dim IndexEnd As Integer
 
@@ -279,13 +279,13 @@ Public Class DelayMeasurementFunctions
         IndexEnd = Values.Length - 1 - i
         IndexStart = -IndexEnd
       End If
-      nrv = 0
+      Sum = 0
       n = 0
       For j = IndexStart To IndexEnd
-        nrv += 10 ^ (Values(i + j) / 20)
+        Sum += 10 ^ (Values(i + j) / 20)
         n += 1
       Next
-      SmoothedValues(i) = 20 * Math.Log10(nrv / n)
+      SmoothedValues(i) = 20 * Math.Log10(Sum / n)
     Next
     Return SmoothedValues
   End Function
@@ -328,9 +328,9 @@ Public Class DelayMeasurementFunctions
     For i As Integer = 1 To Values.Length - 1
       For j As Integer = 1 To Values.Length - i
         If Values(j) < Values(j - 1) Then
-          Dim nrv As Double = Values(j)
+          Dim Temp As Double = Values(j)
           Values(j) = Values(j - 1)
-          Values(j - 1) = nrv
+          Values(j - 1) = Temp
         End If
       Next
     Next
@@ -340,9 +340,9 @@ Public Class DelayMeasurementFunctions
     For i As Integer = 1 To Values.Length - 1
       For j As Integer = 1 To Values.Length - i
         If Values(j) < Values(j - 1) Then
-          Dim nrv As Date = Values(j)
+          Dim Temp As Date = Values(j)
           Values(j) = Values(j - 1)
-          Values(j - 1) = nrv
+          Values(j - 1) = Temp
         End If
       Next
     Next
@@ -954,7 +954,7 @@ Public Class DelayMeasurementFunctions
     Dim B() As Single
     Dim i As Integer
     Dim j As Integer
-    Dim Maximum As Integer
+    Dim BinSize As Integer
     Dim MaximumCurve As Curve
     Dim n() As Single
     Dim BrokenXArray() As Single
@@ -1081,34 +1081,34 @@ Public Class DelayMeasurementFunctions
       ' Bin size that thins the correlation to roughly 300 display points. For example, 16384
       ' points give Round(54.61 - 0.5) = 54. With 300 points or fewer this is 0; the next division
       ' then throws, and the method returns False.
-      Maximum = CInt(Math.Round((BrokenXArray.Length / 300) - 0.5))
+      BinSize = CInt(Math.Round((BrokenXArray.Length / 300) - 0.5))
 
       ' Whole bins only, so no bin reads past the end of n. For example, 16384 \ 54 gives 303
       ' elements.
-      ReDim YValues(PointCount \ Maximum - 1)
+      ReDim YValues(PointCount \ BinSize - 1)
       ReDim XValues(YValues.Length - 1)
 
       For i = 0 To YValues.Length - 2
         YValues(i) = -1.0E+20
-        For j = 1 To Maximum - 1
-          X = Math.Abs(n(Maximum * i + j))
-          Y = BrokenXArray((Maximum * i) + j)
-          If X > YValues(i) Then
-            YValues(i) = X
-            XValues(i) = Y
+        For j = 1 To BinSize - 1
+          Y = Math.Abs(n(BinSize * i + j))
+          X = BrokenXArray((BinSize * i) + j)
+          If Y > YValues(i) Then
+            YValues(i) = Y
+            XValues(i) = X
           End If
         Next
       Next
 
       ' Samples past the last full bin are peak-held into the final element, whose X is placed at
       ' that bin's centre in ms.
-      If n.Length > Maximum * (YValues.Length - 2) + Maximum Then
-        XValues(YValues.Length - 1) = Maximum * (YValues.Length - 0.5) * _SpeedFactor / 48
-        YValues(YValues.Length - 1) = Math.Abs(n(Maximum * (YValues.Length - 1)))
-        For j = Maximum * (YValues.Length - 1) + 1 To n.Length - 1
-          X = Math.Abs(n(j))
-          If X > YValues(YValues.Length - 1) Then
-            YValues(YValues.Length - 1) = X
+      If n.Length > BinSize * (YValues.Length - 2) + BinSize Then
+        XValues(YValues.Length - 1) = BinSize * (YValues.Length - 0.5) * _SpeedFactor / 48
+        YValues(YValues.Length - 1) = Math.Abs(n(BinSize * (YValues.Length - 1)))
+        For j = BinSize * (YValues.Length - 1) + 1 To n.Length - 1
+          Y = Math.Abs(n(j))
+          If Y > YValues(YValues.Length - 1) Then
+            YValues(YValues.Length - 1) = Y
           End If
         Next
       End If
@@ -1177,7 +1177,7 @@ Public Class DelayMeasurementFunctions
     Dim B() As Single
     Dim i As Integer
     Dim j As Integer
-    Dim Maximum As Integer
+    Dim BinSize As Integer
     Dim MaximumCurve As Curve
     Dim n() As Single
     Dim BrokenXArray() As Single
@@ -1285,31 +1285,31 @@ Public Class DelayMeasurementFunctions
         Return False
       End If
 
-      Maximum = CInt(Math.Round((BrokenXArray.Length / 300) - 0.5))
+      BinSize = CInt(Math.Round((BrokenXArray.Length / 300) - 0.5))
 
       ' Whole bins only: a rounded-up count would read past the end of n in the last bin.
-      ReDim YValues(PointCount \ Maximum - 1)
+      ReDim YValues(PointCount \ BinSize - 1)
       ReDim XValues(YValues.Length - 1)
 
       For i = 0 To YValues.Length - 1
         YValues(i) = -1.0E+20
-        For j = 1 To Maximum - 1
-          X = Math.Abs(n(Maximum * i + j))
-          Y = BrokenXArray((Maximum * i) + j)
-          If X > YValues(i) Then
-            YValues(i) = X
-            XValues(i) = Y
+        For j = 1 To BinSize - 1
+          Y = Math.Abs(n(BinSize * i + j))
+          X = BrokenXArray((BinSize * i) + j)
+          If Y > YValues(i) Then
+            YValues(i) = Y
+            XValues(i) = X
           End If
         Next
       Next
 
-      If n.Length > Maximum * (YValues.Length - 2) + Maximum Then
-        XValues(YValues.Length - 1) = Maximum * (YValues.Length - 0.5) * _SpeedFactor / 48
-        YValues(YValues.Length - 1) = Math.Abs(n(Maximum * (YValues.Length - 2)))
-        For j = Maximum * (YValues.Length - 2) + 1 To n.Length - 1
-          X = Math.Abs(n(j))
-          If X > YValues(YValues.Length - 1) Then
-            YValues(YValues.Length - 1) = X
+      If n.Length > BinSize * (YValues.Length - 2) + BinSize Then
+        XValues(YValues.Length - 1) = BinSize * (YValues.Length - 0.5) * _SpeedFactor / 48
+        YValues(YValues.Length - 1) = Math.Abs(n(BinSize * (YValues.Length - 2)))
+        For j = BinSize * (YValues.Length - 2) + 1 To n.Length - 1
+          Y = Math.Abs(n(j))
+          If Y > YValues(YValues.Length - 1) Then
+            YValues(YValues.Length - 1) = Y
           End If
         Next
       End If

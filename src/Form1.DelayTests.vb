@@ -194,7 +194,7 @@ Partial Public Class Form1
         Editor.Dispose()
     End Sub
 
-    Private Sub RetriesUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RetriesUpDown.ValueChanged
+    Private Sub RetriesUpDown_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RetriesUpDown.ValueChanged
         ' Takes effect at once on the measurement object, so the next run uses the new retry
         ' count. The Decimal value is converted to the type of MaxRetry.
         DelayMeasurement.MaxRetry = RetriesUpDown.Value

@@ -257,7 +257,7 @@ Partial Public Class Form1
         Dim ok As Boolean = True
         Dim StrSignalFile As String
         Dim AnFilter As String = String.Empty
-        Dim StrVoltageRange As String
+        Dim StrCaptureDuration As String
         Dim Status As Boolean = False
 
         ' The signal choice is checked first, so a missing selection returns before any
@@ -273,13 +273,13 @@ Partial Public Class Form1
             Select Case DelaySignalComboBox.SelectedIndex
                 Case 0
                     StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_32k_48kHz.wav"
-                    StrVoltageRange = "1.35 S"
+                    StrCaptureDuration = "1.35 S"
                 Case 1
                     StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_64k_48kHz.wav"
-                    StrVoltageRange = "2.6 S"
+                    StrCaptureDuration = "2.6 S"
                 Case 2
                     StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "ef1_2nd_SWB.wav"
-                    StrVoltageRange = "3.1 S"
+                    StrCaptureDuration = "3.1 S"
             End Select
         End If
 
@@ -353,8 +353,8 @@ Partial Public Class Form1
                 If KeepMonitorCheckBox.Checked Then SetUPVMonitor()
 
 
-                'Set voltage range
-                UPVCommand("SENS7:TRIG:TRCL " & StrVoltageRange)
+                'Set capture duration
+                UPVCommand("SENS7:TRIG:TRCL " & StrCaptureDuration)
 
             Else
                 MessageBox.Show("Setup file" & ControlChars.CrLf & _
@@ -606,7 +606,7 @@ Partial Public Class Form1
 
         Dim ok As Boolean = True
         Dim StrSignalFile As String
-        Dim StrVoltageRange As String
+        Dim StrCaptureDuration As String
         Dim AnFilter As String = String.Empty
         Dim GenFilter As String = String.Empty
         Dim Status As Boolean = False
@@ -622,13 +622,13 @@ Partial Public Class Form1
             Select Case DelaySignalComboBox.SelectedIndex
                 Case 0
                     StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_32k_48kHz.wav"
-                    StrVoltageRange = "1.35 S"
+                    StrCaptureDuration = "1.35 S"
                 Case 1
                     StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "CSS_64k_48kHz.wav"
-                    StrVoltageRange = "2.6 S"
+                    StrCaptureDuration = "2.6 S"
                 Case 2
                     StrSignalFile = WorkingDir & IO.Path.DirectorySeparatorChar & "ef1_2nd_SWB.wav"
-                    StrVoltageRange = "3.1 S"
+                    StrCaptureDuration = "3.1 S"
             End Select
 
         End If
@@ -698,8 +698,8 @@ Partial Public Class Form1
 
                 If KeepMonitorCheckBox.Checked Then SetUPVMonitor()
 
-                'Set voltage range
-                UPVCommand("SENS7:TRIG:TRCL " & StrVoltageRange)
+                'Set capture duration
+                UPVCommand("SENS7:TRIG:TRCL " & StrCaptureDuration)
 
             Else
                 MessageBox.Show("Setup file" & ControlChars.CrLf & _

@@ -162,7 +162,7 @@ Partial Public Class Form1
         Dim ShowUpgrade As Boolean = True
         Dim IsUpgrade As Boolean = False
         Dim Files() As String
-        Dim Version1GA62 As Integer
+        Dim FirmwareVersion As Integer
 
         Try
             ' If listing processes fails, startup goes on as if no other copy were running.
@@ -247,13 +247,13 @@ Partial Public Class Form1
 
         ' Test the firmware capablilities of the instrument
         UPVRemote.InitiateUpx("localhost")
-        Version1GA62 = Calib.FirmwareVersion()
+        FirmwareVersion = Calib.FirmwareVersion()
         ' Save and set clipboard profile
         OldClipboardProfile = UPVRemote.UPVQuery2("SYSTem:PROFile:CLIPboard?")
         UPVRemote.CloseUpx()
         ' End test
 
-        If Version1GA62 < 3003001 Then
+        If FirmwareVersion < 3003001 Then
             MessageBox.Show("For analyzer function POLQA," & vbCrLf & "Firmware version 3.3.1. or higher" & vbCrLf & "is recommended.", "1GA62", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             If AutoGainRadioButton.Checked = True Then
                 NormalizeOnceRadioButton.Checked = True

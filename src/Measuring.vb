@@ -85,14 +85,14 @@ Partial Public Class Measuring
         End Set
     End Property
 
-    Private StartInstance As Long
+    Private StartTickCount As Long
     ''' <summary>
-    ''' The Windows Forms timer ticks on the message loop, so no tick can read StartInstance before
+    ''' The Windows Forms timer ticks on the message loop, so no tick can read StartTickCount before
     ''' it is set below.
     ''' </summary>
     Public Sub StartProgressBar()
         Timer1.Start()
-        StartInstance = Environment.TickCount
+        StartTickCount = Environment.TickCount
         ProgressBar1.Value = 0
         ProgressBar1.Visible = True
     End Sub
@@ -120,7 +120,7 @@ Partial Public Class Measuring
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         If Me.Visible Then
-            Dim nextValue As Integer = (Environment.TickCount - StartInstance) / (10 * _MeasurementDuration)
+            Dim nextValue As Integer = (Environment.TickCount - StartTickCount) / (10 * _MeasurementDuration)
             If nextValue < 100 Then
                 ProgressBar1.Value = nextValue
                 Application.DoEvents()
