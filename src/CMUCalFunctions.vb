@@ -708,7 +708,6 @@ Public Class CMUCalFunctions
 
     Dim Value As String
     Dim StrArr() As String
-    Dim Version As Integer
 
     Try
 
@@ -2966,9 +2965,7 @@ Public Class CMUCalFunctions
 
     Try
 
-      Dim Version As Integer = GetFWVersion()
-
-      Return Version
+      Return GetFWVersion()
 
     Catch ex As Exception
 

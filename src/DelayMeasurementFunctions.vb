@@ -881,7 +881,6 @@ Public Class DelayMeasurementFunctions
   ''' SetScreenshot must have run first. It returns Nothing if no image arrives.
   ''' </summary>
   Public Function CurveDiagram(ByVal XValues() As Double, ByVal YValues() As Double) As Image
-    Dim Obj As Object
     Dim CurveImage As Image = Nothing
     Dim ImageData As IDataObject
     Dim ImageFormat() As String
@@ -925,8 +924,7 @@ Public Class DelayMeasurementFunctions
         CurveImage = CType(ImageData.GetData(DataFormats.Bitmap), Image)
 
         If CurveImage Is Nothing Then
-          Obj = ImageData.GetData("image/bmp")
-          CurveImage = Image.FromStream(CType(Obj, Stream))
+          CurveImage = Image.FromStream(CType(ImageData.GetData("image/bmp"), Stream))
         End If
 
       Catch ex As Exception

@@ -18,7 +18,7 @@ Public Class FastCorrelator
             Result(j) = 0
             For i = 0 To Real.Length - 1
                 If (j <> i) Then
-                    Result(j) += Real(i) / CInt(j - i)
+                    Result(j) += Real(i) / (j - i)
                 End If
             Next
             Result(j) = CSng(Result(j) / Math.PI)

@@ -3,13 +3,6 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
-#Region " Variable Definitions "
-#End Region
-
 #Region " Type Definitions "
     ''' <summary>
     ''' Value type: TestObject is edited field by field in place, and any copy taken of it does not

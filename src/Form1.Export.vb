@@ -10,12 +10,6 @@ Imports System.Drawing.Drawing2D
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Class Variables"
-#End Region 'Class Variables
-
-#Region "Designer Variables"
-#End Region 'Designer Variables
-
 #Region "Subs"
     ''' <summary>
     ''' Writes every statistics row and then every result row to one file. Each block starts with a

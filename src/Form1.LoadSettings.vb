@@ -1,12 +1,6 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-
-#Region "Working Variables"
-
-
-#End Region
-
     ''' <summary>
     ''' Reads setup.set from WorkingDir into the form's controls and fields, then loads data.xml
     ''' into XMLData. Each setting takes one line in a fixed order after the "UPV_1GA50_SETUP"

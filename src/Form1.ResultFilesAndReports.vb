@@ -7,10 +7,6 @@ Imports System.Media
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
     Private Sub LoadSignalList()
         Dim TempXMLData As New SignalStructure
         Dim SignalRegister As DataRow

@@ -1,16 +1,7 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Member variables of Form1 (continued)"
-
-#End Region
-
-#Region "Properties of Form1 (continued)"
-
-#End Region
-
-
-#Region "Member functions of Form 1 (continued)"
+#Region "Member functions of Form 1"
 
 
     'Purpose: measure RoundTrip delay of a signal in table row SignalTableRow
