@@ -1637,10 +1637,11 @@ Public Class DelayMeasurementFunctions
       SetScreenshot(WorkingDirectory, 280, 200)
 
       SignalType = UPVQuery("SOUR:FUNC?")
-      ' This first check hides the windows directly rather than calling EndMeasuring, so the flag
-      ' and the message stay as they are; Break tells the caller to end the run.
+      ' This first check hides the windows directly rather than calling EndMeasuring, so the message
+      ' stays as it is; Break tells the caller to end the run, and the flag is cleared for the next.
       If _BreakMeasurement Then
         Break = True
+        _BreakMeasurement = False
         MeasureBox.Hide()
         ResultBox.Hide()
         Return False
@@ -1686,6 +1687,7 @@ Public Class DelayMeasurementFunctions
           Application.DoEvents()
           If _BreakMeasurement Then
             Break = True
+            _BreakMeasurement = False
             MeasureBox.Hide()
             ResultBox.Hide()
             Return False

@@ -134,6 +134,9 @@ Public Class DelayTabTests
         Assert.NotNull(Cancelled)
         Assert.EndsWith("Delay_Uplink.set'", SendToAnalyzer("MMEMory:LOAD:STATe?"))
         Assert.DoesNotContain(Rows(), Function(R) R.Contains("Mobile Loop"))
+        ' The cancel is spent with the run, so the next measurement is not broken.
+        UI.Run(Sub() Main.UplinkDelayButton.PerformClick())
+        Assert.Equal((Measurement.UplinkDelay / 48.0).ToString("0.000"), Main.DelayResultTextBox.Text)
     End Sub
 
     <Fact>
